@@ -150,9 +150,9 @@ Public Class frmProductionStartUp
 
                 Dim RequestDataBuffer(1) As Byte
                 Dim ResponseData(12) As Byte
-                RequestDataBuffer(0) = Register.Status 'register number
+                RequestDataBuffer(0) = 5 'register number
                 RequestDataBuffer(1) = 2 ' bytes to read
-                ResponseData = M3Communication.SendMessageAndGetResponse(ID, Command.ReadRegister, Response.ACK, RequestDataBuffer, "frmProductionStartUp.ProductionStartUp")
+                ResponseData = M3Communication.SendMessageAndGetResponse(ID, 1, 251, RequestDataBuffer, "frmProductionStartUp.ProductionStartUp")
 
                 Dim StringConversion As String = Format(M3Sensor.DegC(ResponseData(10)), "##.0")
                 strRefTemperature = "Reference Temperature = " & StringConversion & " Degrees C    "

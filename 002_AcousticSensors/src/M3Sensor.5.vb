@@ -17,11 +17,6 @@ Partial Public Class M3Sensor
 
 #End Region
 
-    Public Const errorBootloader As Integer = vbObjectError + 6666
-    Public Const errorValidateEepromWrite As Integer = vbObjectError + 6668
-    Public Const errorWriteValidation As Integer = vbObjectError + 6670
-    Public Const errorClearDataHistory As Integer = vbObjectError + 6671
-    Public Const errorBoot As Integer = vbObjectError + 6672
 
 #Region "Functions"
     Sub WriteEE2Bytes(ByVal EEadr, ByVal EEdata)

@@ -6,7 +6,9 @@ Option Explicit On
 ''' </summary>
 Public Class Stopwatch
 	Private mlngStart As Long
-	Private Declare Function timeGetTime Lib "winmm.dll" () As Long
+	Private Function timeGetTime() As Long
+		Return System.Diagnostics.Stopwatch.GetTimestamp() * 1000 \ System.Diagnostics.Stopwatch.Frequency
+	End Function
 	
 	Public Sub StartTimer()
 		mlngStart = timeGetTime
