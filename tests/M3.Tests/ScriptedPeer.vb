@@ -7,8 +7,8 @@ Imports System.IO.Ports
 Public Class ScriptedPeer
     Implements IDisposable
 
-    Public Const HostTty As String = "/tmp/ttyM3testhost"
-    Private Const PeerTty As String = "/tmp/ttyM3testpeer"
+    Public Shared ReadOnly HostTty As String = "/tmp/ttyM3testhost" & Process.GetCurrentProcess().Id
+    Private Shared ReadOnly PeerTty As String = "/tmp/ttyM3testpeer" & Process.GetCurrentProcess().Id
     Private Socat As Process
     Private PeerPort As SerialPort
     Public ReadOnly Frames As New List(Of Byte())

@@ -1,0 +1,36 @@
+''' <summary>
+''' Test helper: socat and the sensor stand-in (stubs/M3SensorSim) on a pty pair of this test
+''' run's own, with M3Communication's port pointed at the host end. Sensors as on the stand-in's
+''' command line, e.g. "0013A200404BAEE6:51" or "0013A200404BAEE8:boot".
+''' </summary>
+Public Class SimulatedSensors
+    Implements IDisposable
+
+    Public Shared ReadOnly HostTty As String = "/tmp/ttyM3simhost" & Process.GetCurrentProcess().Id
+    Private Shared ReadOnly SensorTty As String = "/tmp/ttyM3simsensor" & Process.GetCurrentProcess().Id
+    Private Socat, Sim As Process
+
+    Public Sub New(ParamArray Sensors() As String)
+        Dim Root As String = IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SimulatedSensors).Assembly.Location), "../../../../.."))
+        IO.File.Delete(HostTty) : IO.File.Delete(SensorTty)
+        Socat = Process.Start("socat", "pty,raw,echo=0,link=" & HostTty & " pty,raw,echo=0,link=" & SensorTty)
+        For i As Integer = 1 To 50
+            If IO.File.Exists(HostTty) And IO.File.Exists(SensorTty) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Dim Info As New ProcessStartInfo("mono", """" & Root & "/stubs/M3SensorSim/bin/Debug/net48/M3SensorSim.exe"" -q " & SensorTty & " " & String.Join(" ", Sensors))
+        Info.UseShellExecute = False
+        Info.EnvironmentVariables("MONO_CONFIG") = Root & "/stubs/mono-config"
+        Sim = Process.Start(Info)
+        Threading.Thread.Sleep(1500)
+        M3Communication.ClosePort()
+        M3Communication.Port = HostTty
+        M3Communication.AbortComm = False
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        M3Communication.ClosePort()
+        Sim.Kill() : Sim.WaitForExit()
+        Socat.Kill() : Socat.WaitForExit()
+    End Sub
+End Class
