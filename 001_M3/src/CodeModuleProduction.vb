@@ -1015,7 +1015,9 @@ ReadSerialNumbersFileErrorTryAgain:
             FilePath = DriveLetter & SnFilePathLocal
         End If
 
-        Dim DirPath As String = System.IO.Path.GetDirectoryName(FilePath)
+        ' The folder is the text before the last "\" (Path.GetDirectoryName gives "" for a Windows path
+        ' under Mono).
+        Dim DirPath As String = Mid(FilePath, 1, InStrRev(FilePath, "\") - 1)
         Dim DateNow As Date
         Dim FileDate As String
 TryToCreateFolder:
@@ -1696,7 +1698,9 @@ Exit4:
             frmProduction.tmrTimeOutPM3.Enabled = True
             frmProduction.Label3.Visible = True
             frmProduction.Label5.Visible = True
-            Shell("C:\M3\ProductionFilesRequired\PM3ProgramFirmware.bat")
+            ' With NoProMate the batch file is written but not run (ProgramPM3FWandRadio_ProcessResults
+            ' then counts the programming as passed).
+            If Not NoProMate Then Shell("C:\M3\ProductionFilesRequired\PM3ProgramFirmware.bat")
             DoEvents()
         Catch ex As Exception
             GenericErrorMessage("Notify Engineering (PM3ProgramSensorFirmware).")

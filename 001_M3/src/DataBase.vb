@@ -2,8 +2,9 @@ Module DataBase
 
     ' Call only once near beginning of test.
     Friend Sub CreateDataBaseFoldersIf(ByVal DBPath As String, ByVal DBControlFolder As String, ByVal DBSensorFolder As String, ByVal DBRadioFolder As String, ByVal DBEnvironmentFolder As String, ByVal DBLabelTemplateFolder As String)
-        ' DBPath is a file path, so its parent folder is created, not DBPath itself.
-        If Not IO.Directory.Exists(IO.Path.GetDirectoryName(DBPath)) Then My.Computer.FileSystem.CreateDirectory(IO.Path.GetDirectoryName(DBPath))
+        ' DBPath is a file path, so its parent folder (the text before the last "\") is created,
+        ' not DBPath itself. (Path.GetDirectoryName gives "" for a Windows path under Mono.)
+        If Not IO.Directory.Exists(Mid(DBPath, 1, InStrRev(DBPath, "\") - 1)) Then My.Computer.FileSystem.CreateDirectory(Mid(DBPath, 1, InStrRev(DBPath, "\") - 1))
         If Not IO.Directory.Exists(DBControlFolder) Then My.Computer.FileSystem.CreateDirectory(DBControlFolder)
         If Not IO.Directory.Exists(DBSensorFolder) Then My.Computer.FileSystem.CreateDirectory(DBSensorFolder)
         If Not IO.Directory.Exists(DBRadioFolder) Then My.Computer.FileSystem.CreateDirectory(DBRadioFolder)

@@ -66,12 +66,12 @@ Public Class frmProductionStartUp
                                 "C:\M3\DataBase\Support\LabelTemplateFiles")
         If Not NoServer Then
             CreateDataBaseFoldersIf( _
-                                    "\\fileserver.example\Public Folders\M3Production\DataBase\M3DataBase.csv", _
-                                    "\\fileserver.example\Public Folders\M3Production\DataBase\Support\ControlFiles", _
-                                    "\\fileserver.example\Public Folders\M3Production\DataBase\Support\SensorFiles", _
-                                    "\\fileserver.example\Public Folders\M3Production\DataBase\Support\RadioFiles", _
-                                    "\\fileserver.example\Public Folders\M3Production\DataBase\Support\EnvironmentFiles", _
-                                    "\\fileserver.example\Public Folders\M3Production\DataBase\Support\LabelTemplateFiles")
+                                    "\\FILESERVER\Public Folders\M3Production\DataBase\M3DataBase.csv", _
+                                    "\\FILESERVER\Public Folders\M3Production\DataBase\Support\ControlFiles", _
+                                    "\\FILESERVER\Public Folders\M3Production\DataBase\Support\SensorFiles", _
+                                    "\\FILESERVER\Public Folders\M3Production\DataBase\Support\RadioFiles", _
+                                    "\\FILESERVER\Public Folders\M3Production\DataBase\Support\EnvironmentFiles", _
+                                    "\\FILESERVER\Public Folders\M3Production\DataBase\Support\LabelTemplateFiles")
         End If
 
         ReadControlFiles()
@@ -166,8 +166,9 @@ Public Class frmProductionStartUp
 
 
             ' Exit Sub must follow, because code below would touch controls of the disposed form.
-            Me.Dispose()
+            ' The next window is shown first, so the program does not end with its last window.
             frmScanPartNumber.Show()
+            Me.Dispose()
             Exit Sub
         End If
 2:      RegularFont(Label2)

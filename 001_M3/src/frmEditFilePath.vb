@@ -23,6 +23,9 @@ Public Class frmEditFilePath
         If (txtAutoSendFilePath.Text <> InitialAutoSendFilePath) Then
             AcousticSensors.M3Communication.AutoSendWriter = Nothing
         End If
+        ' The monitor that opened this dialog shows the new base path.
+        frmMonitorAutoSend.lblAutoSendFilePath.Text = txtAutoSendFilePath.Text
+        Me.Close()
     End Sub
 
 End Class

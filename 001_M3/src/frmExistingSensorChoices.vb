@@ -32,12 +32,12 @@ Public Class frmExistingSensorChoices
 
         ' Set only on OK; Cancel leaves all of these unchanged.
         CodeModuleProduction.Old_Unit = True
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub frmExistingSensorChoices_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

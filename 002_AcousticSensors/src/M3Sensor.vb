@@ -229,7 +229,7 @@ Partial Public Class M3Sensor
 
         Parameters.Add(OutgoingMessageModePS)
         Parameters.Add(CommFailBootPS)
-        Parameters.Add(UseSpMpThreshFromEE)
+        Parameters.Add(UseSpMpThreshFromEEPS)
 
         Parameters.Add(Thresh1MpPS)
         Parameters.Add(Thresh2MpPS)

@@ -26,7 +26,7 @@ Public Class frmEEPROM
 
         ' 102 lines of ten plus one of four give 1024 bytes.
         If BytesToShow = 1024 Then
-            ReadAllEEPROM(128)
+            ReadAllEEPROM(1024)
             LastLine = 9
             For j = 0 To 102
                 If j = 102 Then LastLine = 3

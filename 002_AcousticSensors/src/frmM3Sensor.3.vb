@@ -61,9 +61,9 @@ Partial Public Class frmM3Sensor
         'Load previously saved form states
         '
         If My.Settings.frmM3SensorStates Is Nothing Then
-            ' Created once so the keyed lookup below always has a collection to search. A VB
-            ' Collection cannot be saved to the settings file, so the states last for this run.
+            ' Created and saved once so the keyed lookup below always has a collection to search.
             My.Settings.frmM3SensorStates = New Collection
+            My.Settings.Save()
         End If
         rtrvdFormInfo = New Collection
         rtrvdFormInfo = My.Settings.frmM3SensorStates

@@ -8,6 +8,7 @@ Namespace My
             ' Any exception stops reading the remaining arguments, but switches already read stay
             ' set.
             Try
+                Dim FactorySwitch As Boolean = False
                 For Each C1 As String In My.Application.CommandLineArgs
                     ' Switches match in any letter case because each argument is upper-cased
                     ' before comparing; unknown arguments are ignored.
@@ -24,13 +25,16 @@ Namespace My
                     If UCase(C1) = "NOSERVER" Then CodeModuleProduction.NoServer = True
                     If UCase(C1) = "DCOFFLINE" Then CodeModuleProduction.DCOffline = True
                     If UCase(C1) = "DCONLINE" Then CodeModuleProduction.DCOnLine = True
-                    If UCase(C1) = "FACTORY5550100123" Or UCase(My.Application.Info.AssemblyName) = "M3-PRODUCTION" Then
-                        CodeModule.FactoryVersion = True
-                        AcousticSensors.GeneralData.FactoryVersion = True
-                        AcousticSensors.M3Communication.MonitorComm = True        ' needed to send pings that leads to ASD's and AMP's getting tested and stay "live"
-                        AcousticSensors.M3Communication.EnableASD = True
-                    End If
+                    If UCase(C1) = "FACTORY5550100123" Then FactorySwitch = True
                 Next
+                ' Tested after the loop, so M3-Production started with no argument is the factory
+                ' version too.
+                If FactorySwitch Or UCase(My.Application.Info.AssemblyName) = "M3-PRODUCTION" Then
+                    CodeModule.FactoryVersion = True
+                    AcousticSensors.GeneralData.FactoryVersion = True
+                    AcousticSensors.M3Communication.MonitorComm = True        ' needed to send pings that leads to ASD's and AMP's getting tested and stay "live"
+                    AcousticSensors.M3Communication.EnableASD = True
+                End If
             Catch ex As Exception
             End Try
         End Sub

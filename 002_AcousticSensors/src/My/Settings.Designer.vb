@@ -18,16 +18,9 @@ Partial Friend NotInheritable Class MySettings
         End Get
     End Property
     
-    <Global.System.Configuration.UserScopedSettingAttribute(),  _
-     Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+    ' Kept for this run only: a VB Collection cannot be written to the settings file, and as a
+    ' stored setting it made every My.Settings.Save() throw.
     Public Property frmM3SensorStates() As Global.Microsoft.VisualBasic.Collection
-        Get
-            Return CType(Me("frmM3SensorStates"),Global.Microsoft.VisualBasic.Collection)
-        End Get
-        Set
-            Me("frmM3SensorStates") = value
-        End Set
-    End Property
     
     <Global.System.Configuration.UserScopedSettingAttribute(),  _
      Global.System.Configuration.DefaultSettingValueAttribute(""),  _
