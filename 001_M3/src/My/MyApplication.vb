@@ -8,8 +8,8 @@ Namespace My
             ' Any exception stops reading the remaining arguments, but switches already read stay
             ' set.
             Try
-                Dim FactorySwitch As Boolean = False
-                For Each C1 As String In My.Application.CommandLineArgs
+                ' One empty argument more, so the assembly-name test below runs with no argument too.
+                For Each C1 As String In My.Application.CommandLineArgs.Concat({""})
                     ' Switches match in any letter case because each argument is upper-cased
                     ' before comparing; unknown arguments are ignored.
                     If UCase(C1) = "PROGRAMFIRMWARELOGGING" Then CodeModuleProduction.ProgramFirmwareLogging = True
@@ -25,16 +25,13 @@ Namespace My
                     If UCase(C1) = "NOSERVER" Then CodeModuleProduction.NoServer = True
                     If UCase(C1) = "DCOFFLINE" Then CodeModuleProduction.DCOffline = True
                     If UCase(C1) = "DCONLINE" Then CodeModuleProduction.DCOnLine = True
-                    If UCase(C1) = "FACTORY5550100123" Then FactorySwitch = True
+                    If UCase(C1) = "FACTORY5550100123" Or UCase(My.Application.Info.AssemblyName) = "M3-PRODUCTION" Then
+                        CodeModule.FactoryVersion = True
+                        AcousticSensors.GeneralData.FactoryVersion = True
+                        AcousticSensors.M3Communication.MonitorComm = True        ' needed to send pings that leads to ASD's and AMP's getting tested and stay "live"
+                        AcousticSensors.M3Communication.EnableASD = True
+                    End If
                 Next
-                ' Tested after the loop, so M3-Production started with no argument is the factory
-                ' version too.
-                If FactorySwitch Or UCase(My.Application.Info.AssemblyName) = "M3-PRODUCTION" Then
-                    CodeModule.FactoryVersion = True
-                    AcousticSensors.GeneralData.FactoryVersion = True
-                    AcousticSensors.M3Communication.MonitorComm = True        ' needed to send pings that leads to ASD's and AMP's getting tested and stay "live"
-                    AcousticSensors.M3Communication.EnableASD = True
-                End If
             Catch ex As Exception
             End Try
         End Sub
