@@ -4,7 +4,7 @@
 set -uo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 cd "$root"
-for p in tests/M3.Tests/M3.Tests.vbproj stubs/M3SensorSim/M3SensorSim.vbproj; do
+for p in tests/M3.Tests/M3.Tests.vbproj 001_M3/production/M3-Production.vbproj 001_M3/cetest/M3-CeTest.vbproj stubs/M3SensorSim/M3SensorSim.vbproj; do
   dotnet build "$p" -nologo -v q -clp:ErrorsOnly || exit 1
 done
 export MONO_CONFIG=$root/stubs/mono-config
