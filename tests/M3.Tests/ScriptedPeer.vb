@@ -17,13 +17,7 @@ Public Class ScriptedPeer
     Private Worker As Threading.Thread
 
     Public Sub New()
-        ' A socat that was killed leaves its links behind, and a new one will not replace them.
-        IO.File.Delete(HostTty) : IO.File.Delete(PeerTty)
-        Socat = Process.Start("socat", "pty,raw,echo=0,link=" & HostTty & " pty,raw,echo=0,link=" & PeerTty)
-        For i As Integer = 1 To 50
-            If IO.File.Exists(HostTty) And IO.File.Exists(PeerTty) Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Socat = StartSocat(HostTty, PeerTty)
         PeerPort = New SerialPort(PeerTty, 9600)
         PeerPort.Open()
         M3Communication.Port = HostTty
@@ -31,6 +25,18 @@ Public Class ScriptedPeer
         Worker = New Threading.Thread(AddressOf Serve) With {.IsBackground = True}
         Worker.Start()
     End Sub
+
+    ''' <summary>A socat pty pair linked under these two names, once both links stand.</summary>
+    Public Shared Function StartSocat(ByVal LinkA As String, ByVal LinkB As String) As Process
+        ' A socat that was killed leaves its links behind, and a new one will not replace them.
+        IO.File.Delete(LinkA) : IO.File.Delete(LinkB)
+        Dim Socat As Process = Process.Start("socat", "pty,raw,echo=0,link=" & LinkA & " pty,raw,echo=0,link=" & LinkB)
+        For i As Integer = 1 To 50
+            If IO.File.Exists(LinkA) And IO.File.Exists(LinkB) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return Socat
+    End Function
 
     ''' <summary>A sensor reply: MAC, then message with its checksum appended.</summary>
     Public Shared Function Reply(ByVal MAC() As Byte, ParamArray Message() As Byte) As Byte()

@@ -12,12 +12,7 @@ Public Class SimulatedSensors
 
     Public Sub New(ParamArray Sensors() As String)
         Dim Root As String = IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SimulatedSensors).Assembly.Location), "../../../../.."))
-        IO.File.Delete(HostTty) : IO.File.Delete(SensorTty)
-        Socat = Process.Start("socat", "pty,raw,echo=0,link=" & HostTty & " pty,raw,echo=0,link=" & SensorTty)
-        For i As Integer = 1 To 50
-            If IO.File.Exists(HostTty) And IO.File.Exists(SensorTty) Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Socat = ScriptedPeer.StartSocat(HostTty, SensorTty)
         Dim Info As New ProcessStartInfo("mono", """" & Root & "/stubs/M3SensorSim/bin/Debug/net48/M3SensorSim.exe"" -q " & SensorTty & " " & String.Join(" ", Sensors))
         Info.UseShellExecute = False
         Info.EnvironmentVariables("MONO_CONFIG") = Root & "/stubs/mono-config"
