@@ -9,9 +9,9 @@ for p in tests/M3.Tests/M3.Tests.vbproj 001_M3/production/M3-Production.vbproj 0
 done
 export MONO_CONFIG=$root/stubs/mono-config
 if [ -z "${DISPLAY:-}" ]; then
-  Xvfb :99 -screen 0 1600x1000x24 >/dev/null 2>&1 & xvfb=$!
-  export DISPLAY=:99
-  sleep 1
+  coproc XV { exec Xvfb -displayfd 1 -screen 0 1600x1000x24 2>/dev/null; }   # a free display number
+  read -r -t 30 display <&"${XV[0]}" || { echo "Xvfb did not start"; exit 1; }
+  xvfb=$XV_PID; export DISPLAY=:$display
 fi
 work=$(mktemp -d)      # the tests' working folder (stands in for C:\M3 and the file server)
 runner=$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe

@@ -1,7 +1,7 @@
 ' Stand-in for the M3 sensors behind the radio gateway (stubs/, test runs only, not shipped).
 ' M3SensorSim opens the sensor end of a socat pty pair (9600 8-N-1) and plays one or more sensors
-' (SimSensor.vb) on it, following /work/shared/m3-protocol.md. Mono raises no DataReceived, so the
-' port is polled.
+' (SimSensor.vb) on it, following the protocol described in the header of
+' 002_AcousticSensors/src/M3Communication.vb. Mono raises no DataReceived, so the port is polled.
 '   M3SensorSim [-q] [--wake=SECONDS] PORT [SENSOR ...]
 '   SENSOR = MAC:MODEL[:MAINFW[:USFW[:INCHES]]]  or  MAC:boot[:MODEL]  (bootloader only)
 '   MAC = 16 hex digits, MODEL = code 50..55; no SENSOR gives the three default sensors below.

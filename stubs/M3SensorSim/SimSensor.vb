@@ -1,8 +1,9 @@
 ' Stand-in for one M3 acoustic level sensor behind the radio gateway (stubs/, test runs only).
 ' It holds the sensor's own state (MAC, model code, firmware versions, 1024-byte EEPROM with the
 ' defaults of M3Sensor.3.vb InitParameterStructures / M3Sensor.2.vb, event counter, stored records)
-' and answers each request of /work/shared/m3-protocol.md from that state. Messages here are
-' without the MAC: IDTag, HostID, LEN, CODE, data..., checksum.
+' and answers each request (as the header of 002_AcousticSensors/src/M3Communication.vb and the
+' callers in M3Sensor*.vb describe it) from that state. Messages here are without the MAC:
+' IDTag, HostID, LEN, CODE, data..., checksum.
 Option Explicit On
 Imports System.Math
 
