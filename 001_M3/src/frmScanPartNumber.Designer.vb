@@ -38,7 +38,7 @@ Partial Class frmScanPartNumber
         '
         'cbPartNumbers
         '
-        Me.cbPartNumbers.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cbPartNumbers.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
         Me.cbPartNumbers.FormattingEnabled = True
         Me.cbPartNumbers.Location = New System.Drawing.Point(29, 58)
         Me.cbPartNumbers.MaxDropDownItems = 20

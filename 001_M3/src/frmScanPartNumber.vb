@@ -28,24 +28,47 @@ Public Class frmScanPartNumber
     ''' </summary>
     Private Sub frmScanPartNumber_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         If AutoChoose = "" Then Exit Sub
-        Dim Wanted As String = UCase(Trim(AutoChoose))
+        Dim Row As Integer = RowOf(AutoChoose)
         AutoChoose = ""
-        For I As Integer = 0 To PneTopIndex
-            If UCase(Trim(PartNumbersEtc(I, 0))) = Wanted Then
-                cbPartNumbers.SelectedIndex = I
-                If ChosenRow = I Then StartProduction()
-                Exit For
-            End If
-        Next
+        If Row < 0 Then Exit Sub
+        cbPartNumbers.SelectedIndex = Row
+        If ChosenRow = Row Then StartProduction()
     End Sub
 
+    ''' <summary>
+    ''' Row of PartNumbersEtc whose part number equals PartNumber (letter case and outer spaces
+    ''' aside), or -1.
+    ''' </summary>
+    Private Function RowOf(ByVal PartNumber As String) As Integer
+        For I As Integer = 0 To PneTopIndex
+            If UCase(Trim(PartNumbersEtc(I, 0))) = UCase(Trim(PartNumber)) Then Return I
+        Next
+        Return -1
+    End Function
+
     Private Sub cbPartNumbers_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbPartNumbers.SelectedIndexChanged
+        Choose(cbPartNumbers.SelectedIndex)
+    End Sub
+
+    ''' <summary>
+    ''' A part number typed or scanned (the scanner types it, then Enter, which is Start Test
+    ''' below) chooses the row whose part number equals it; other text chooses none.
+    ''' </summary>
+    Private Sub cbPartNumbers_TextUpdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbPartNumbers.TextUpdate
+        Choose(RowOf(cbPartNumbers.Text))
+    End Sub
+
+    Private Sub cbPartNumbers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cbPartNumbers.KeyDown
+        If e.KeyCode = Keys.Enter Then btnOK.PerformClick()
+    End Sub
+
+    Private Sub Choose(ByVal Row As Integer)
         ChosenRow = -1
         btnOK.Enabled = False
-        If cbPartNumbers.SelectedIndex < 0 Then Exit Sub
+        If Row < 0 Then Exit Sub
         ' GetInfoForPartNumber ends the program itself when the row cannot be interpreted.
-        If GetInfoForPartNumber(cbPartNumbers.SelectedIndex) Then
-            ChosenRow = cbPartNumbers.SelectedIndex
+        If GetInfoForPartNumber(Row) Then
+            ChosenRow = Row
             btnOK.Enabled = True
         End If
     End Sub

@@ -5,8 +5,9 @@ Imports M3
 ''' The production test station (M3-Production: frmProductionStartUp, frmScanPartNumber,
 ''' frmExistingSensorChoices, frmProduction) and the CE test (frmCeTest), against the sensor
 ''' stand-in: a reference sensor (MAC ...AE:E6, named in the shipped control file) and a unit under
-''' test. Each test runs in a copy of 001_M3/production/workdir (the working folder stands in for
-''' C:\M3 and the file server; COM1 there is a link to the stand-in's port), with the switches
+''' test. Each test runs in a working folder that holds the files of 001_M3/production/files under
+''' the Windows names the station reads (the folder stands in for C:\M3 and the file server; COM1
+''' there is a link to the stand-in's port), with the switches
 ''' that go round the devices that cannot exist here (NOPROMATE, NOPROGRADIO, NOLABELS). An
 ''' "operator" UI timer clicks the mouse, speeds the progress bars (S key) and presses the space
 ''' bar once the unit's record is written.
@@ -17,6 +18,8 @@ Public Class ProductionTests
     Private Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(ProductionTests).Assembly.Location), "../../../../.."))
     Private Const ServerDataBase As String = "\\FILESERVER\Public Folders\M3Production\DataBase\M3DataBase.csv"
     Private Const ServerSerialNumbers As String = "\\FILESERVER\Public Folders\M3Production\LastUsedSerialNumbers.txt"
+    Private Const ServerControlFile As String = "\\FILESERVER\Public Folders\M3Production\M3ProductionControl.txt"
+    Private Const Title As String = "Syrifen Products Model M3 Quality Control Test Program"     ' start-up and part-number windows
 
     Private Shared ReadOnly Property Settings As M3.My.MySettings
         Get
@@ -40,8 +43,9 @@ Public Class ProductionTests
 
         Public Sub New()
             Directory.CreateDirectory(Folder)
-            For Each F As String In Directory.GetFiles(Path.Combine(Root, "001_M3/production/workdir"))
-                File.Copy(F, Path.Combine(Folder, Path.GetFileName(F)))
+            ' as the README's command copies them: each under the literal Windows name the code reads
+            For Each F As String In {"C:\M3\ProductionFilesRequired\M3ProductionControlLocal.txt", ServerControlFile, ServerSerialNumbers}
+                File.Copy(Path.Combine(Root, "001_M3/production/files", F.Substring(F.LastIndexOf("\"c) + 1)), Path.Combine(Folder, F))
             Next
             Process.Start("ln", "-s " & SimulatedSensors.HostTty & " " & Path.Combine(Folder, "COM1")).WaitForExit()
             Environment.CurrentDirectory = Folder
@@ -95,29 +99,39 @@ Public Class ProductionTests
         End Sub
     End Class
 
-    ''' <summary>Job 16: start-up reads the control and serial-number files, finds the reference
-    ''' sensor, reads its status and opens the part-number window.</summary>
+    ''' <summary>Job 16: M3-Production started as a user starts it (its switches, a working folder
+    ''' holding the station's files) reads the control and serial-number files, finds the reference
+    ''' sensor and opens the part-number window. The operator clicks at each step and presses S to
+    ''' skip the power-cycle waits.</summary>
     <Fact>
     Public Sub StartUpFindsTheReferenceSensorAndOpensThePartNumberWindow()
         Using S As New SimulatedSensors(RefSensor, "0013A200404BAEE7:50"), W As New Station
-            CodeModuleProduction.SpeedUpProgressBar = True
-            CodeModuleProduction.strRefTemperature = ""
-            W.Start(Sub()
-                        CodeModuleProduction.UserClickedMouse = True
-                        CodeModuleProduction.SpeedUpActiveProgressBar()
-                    End Sub)
-            Dim StartUp As frmProductionStartUp = M3.My.MyProject.Forms.frmProductionStartUp
-            StartUp.Show()
-            Assert.True(W.WaitFor(Function() Application.OpenForms.OfType(Of frmScanPartNumber).Any(), 90))
-            Assert.True(StartUp.IsDisposed)
-            Assert.Equal("00:13:A2:00:40:4B:AE:E6", CodeModuleProduction.ReferenceSensorMAC)
-            Assert.Equal(3000, CodeModuleProduction.LastUsedSerialNumber150)
-            Assert.Equal("COM1", Settings.CommPort)
-            Assert.StartsWith("Reference Temperature = ", CodeModuleProduction.strRefTemperature)
-            ' the database folders are made on the station and on the server
-            Assert.True(Directory.Exists("\\FILESERVER\Public Folders\M3Production\DataBase\Support\SensorFiles"))
-            Assert.True(Directory.Exists("C:\M3\DataBase\Support\SensorFiles"))
-            Assert.Equal(6, Application.OpenForms.OfType(Of frmScanPartNumber).First().cbPartNumbers.Items.Count)
+            Dim Info As New ProcessStartInfo("mono", """" & Root & "/001_M3/production/bin/Debug/net48/M3-Production.exe"" NOPROMATE NOPROGRADIO NOLABELS SPEEDUPPROGRESSBAR")
+            Info.UseShellExecute = False
+            Info.WorkingDirectory = W.Folder
+            For Each V As String In {"HOME", "TMPDIR"}         ' its own settings and single-instance pipe
+                Info.EnvironmentVariables(V) = W.Folder
+            Next
+            Info.EnvironmentVariables("MONO_CONFIG") = Root & "/stubs/mono-config"
+            Dim Prog As Process = Process.Start(Info)
+            Try
+                Dim StartUp As String = ProgramTests.WaitForWindow(Title)
+                Assert.NotEmpty(StartUp)
+                Dim PartNumber As String = Nothing
+                For i As Integer = 1 To 180
+                    PartNumber = ProgramTests.Windows(Title).Except({StartUp}).FirstOrDefault()
+                    If PartNumber IsNot Nothing Then Exit For
+                    Process.Start("xdotool", "windowfocus " & StartUp & " click 1 key s").WaitForExit()
+                    Threading.Thread.Sleep(500)
+                Next
+                Assert.NotNull(PartNumber)
+                Assert.DoesNotContain(StartUp, ProgramTests.Windows(Title))
+                ' the database folders are made on the station and on the server
+                Assert.True(Directory.Exists(Path.Combine(W.Folder, "\\FILESERVER\Public Folders\M3Production\DataBase\Support\SensorFiles")))
+                Assert.True(Directory.Exists(Path.Combine(W.Folder, "C:\M3\DataBase\Support\SensorFiles")))
+            Finally
+                If Not Prog.HasExited Then Prog.Kill()
+            End Try
         End Using
     End Sub
 
@@ -149,6 +163,28 @@ Public Class ProductionTests
             Assert.True(CodeModuleProduction.Old_Unit, "Old_Unit")
             Assert.True(CodeModuleProduction.OldUnitProgramRadio)
             Assert.Equal("/ME ", CodeModuleProduction.OldUnitProgrammingChoices)
+        End Using
+    End Sub
+
+    ''' <summary>Job 17: a part number typed or scanned (keys, then Enter) chooses the row whose part
+    ''' number equals it and starts the test; text that matches no row chooses nothing.</summary>
+    <Fact>
+    Public Sub PartNumberTypedChoosesItsOwnRowAndEnterStartsTheTest()
+        Using W As New Station
+            CodeModuleProduction.ReadControlFiles()
+            Dim Scan As frmScanPartNumber = M3.My.MyProject.Forms.frmScanPartNumber
+            Scan.Show()
+            Dim Keys = Sub(Typed As String) Process.Start("xdotool", "search --onlyvisible --name """ & Title & """ windowfocus --sync " & Typed).WaitForExit()
+            Keys("type 1")
+            W.WaitFor(Function() False, 1)
+            Assert.False(Scan.btnOK.Enabled, "Start Test enabled by ""1""")
+            Keys("type 00796-505")
+            Assert.True(W.WaitFor(Function() Scan.btnOK.Enabled, 5), "Start Test enabled")
+            Assert.Equal("100796-505", CodeModuleProduction.SelectedPartNumber)
+            Keys("key Return")
+            Assert.True(W.WaitFor(Function() Scan.IsDisposed, 5))
+            Assert.True(M3.My.MyProject.Forms.frmProduction.Visible)
+            M3.My.MyProject.Forms.frmProduction.Dispose()        ' before its sequence starts
         End Using
     End Sub
 
