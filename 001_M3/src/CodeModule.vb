@@ -223,9 +223,9 @@ Module CodeModule
         Dim SerNum As String
 
         For Indx = 0 To frmSensorListOnLine.lvSensorListOnLine.Items.Count - 1
-            ' Column 3 holds the serial number that is used as the key into colSensors. Column 1
-            ' is the availability text.
-            SerNum = frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).SubItems(3).Text
+            ' Column 2 holds the MAC that is used as the key into colSensors. Column 1 is the
+            ' availability text.
+            SerNum = frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).SubItems(2).Text
             If frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).Checked Then
                 ' A checked row whose availability is "NO" is unchecked instead of shown.
                 If frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).SubItems(1).Text = "NO" Then

@@ -109,23 +109,7 @@ Public Class frmSensorListOnLine
 
     Private Sub lvSensorListOnLine_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lvSensorListOnLine.ItemChecked
         If Filling Then Exit Sub
-        ' An unavailable sensor has no window to show, so its check mark is taken off again.
-        If e.Item.SubItems(1).Text = "NO" Then
-            If e.Item.Checked Then e.Item.Checked = False
-            Exit Sub
-        End If
-        ' colSensors is keyed by MAC. A sensor no longer in it is ignored.
-        Try
-            With CType(colSensors(e.Item.SubItems(2).Text), M3Sensor).SensorForm
-                If e.Item.Checked Then
-                    .Visible = True
-                    .Activate()
-                Else
-                    .Visible = False
-                End If
-            End With
-        Catch ex As Exception
-        End Try
+        DisplayOnlyCheckedSensors()
     End Sub
 
 End Class

@@ -381,6 +381,7 @@ Public Module M3Communication
             If DiscardInput Then SerialPort.DiscardInBuffer()
             SerialPort.Write(Frame, 0, Frame.Length)
         Catch ex As Exception
+            ClosePort()         ' so the next message opens the port afresh
             Err.Raise(vbObjectError + 5559, "M3Communication, Caller: " & Caller, "Serial port " & mPort & " failed: " & ex.Message)
         End Try
         LastMessage.StartTimer()
@@ -464,6 +465,7 @@ Public Module M3Communication
                 Next
             End If
         Catch ex As Exception
+            ClosePort()         ' so the next message opens the port afresh
             Err.Raise(vbObjectError + 5559, "M3Communication", "Serial port " & mPort & " failed: " & ex.Message)
         End Try
         Return Count

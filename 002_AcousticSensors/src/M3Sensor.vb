@@ -298,7 +298,7 @@ Partial Public Class M3Sensor
             Dim ReadFile As StreamReader = New StreamReader(FilePath)
             Do
                 ThisString = ReadFile.ReadLine
-            Loop While ThisString = ""
+            Loop While ThisString = "" And Not ReadFile.EndOfStream
             ' The format is decided from the first non-blank line only, upper-cased. "XML" selects
             ' XmlSerializer, and the script-export marker selects the line parser.
             ThisString = UCase(ThisString)

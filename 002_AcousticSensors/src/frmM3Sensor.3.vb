@@ -833,8 +833,9 @@ PosDeal:
             'Collect the end of the waveform if any
             If OnLine Then
                 Try
-                    ' The high EEPROM read is done only when the cycles box shows 1 or 4.
-                    If CInt(cboWaveformCycles.Text) = 1 Or CInt(cboWaveformCycles.Text) = 4 Then
+                    ' The high EEPROM read is done only when the cycles box shows 1 or 4, and not
+                    ' after an abort.
+                    If (CInt(cboWaveformCycles.Text) = 1 Or CInt(cboWaveformCycles.Text) = 4) And Not M3Communication.AbortComm Then
                         Sensor.HighEepromToArray()
                     End If
 

@@ -222,8 +222,6 @@ Partial Public Class frmM3Sensor
         Dim i As Integer
         Dim j As Integer
         Dim DeviceRecord(7) As Byte
-        ' ClearHistoryInPC leaves Sensor.StatusData1D as it is, so every record shown here is
-        ' appended to it again. Only btnClearTableClick empties it.
         ClearHistoryInPC()
         For i = 0 To History.GetUpperBound(1)
             For j = 0 To 7
@@ -487,6 +485,7 @@ Partial Public Class frmM3Sensor
         ' ListView.Clear removes the columns as well as the items, so InitHistoryViewer must run
         ' after it to rebuild the headers.
         lvHistoryViewer.Clear()
+        Sensor.StatusData1D = New Byte() {}
         InitHistoryViewer()
     End Sub
 

@@ -106,14 +106,7 @@ Public Class ProductionTests
     <Fact>
     Public Sub StartUpFindsTheReferenceSensorAndOpensThePartNumberWindow()
         Using S As New SimulatedSensors(RefSensor, "0013A200404BAEE7:50"), W As New Station
-            Dim Info As New ProcessStartInfo("mono", """" & Root & "/001_M3/production/bin/Debug/net48/M3-Production.exe"" NOPROMATE NOPROGRADIO NOLABELS SPEEDUPPROGRESSBAR")
-            Info.UseShellExecute = False
-            Info.WorkingDirectory = W.Folder
-            For Each V As String In {"HOME", "TMPDIR"}         ' its own settings and single-instance pipe
-                Info.EnvironmentVariables(V) = W.Folder
-            Next
-            Info.EnvironmentVariables("MONO_CONFIG") = Root & "/stubs/mono-config"
-            Dim Prog As Process = Process.Start(Info)
+            Dim Prog As Process = ProgramTests.StartProgram(W.Folder, "NOPROMATE NOPROGRADIO NOLABELS SPEEDUPPROGRESSBAR", Root & "/001_M3/production/bin/Debug/net48/M3-Production.exe")
             Try
                 Dim StartUp As String = ProgramTests.WaitForWindow(Title)
                 Assert.NotEmpty(StartUp)

@@ -136,6 +136,10 @@ Public Class SensorJobTests
                           End Function
             Main.SearchForSensorsToolStripMenuItem.PerformClick()
             Assert.Equal({"yes|" & MacE6, "NO|" & MacE7}, Rows())
+            ' a row marked NO cannot stay checked
+            Dim NoRow As ListViewItem = List.lvSensorListOnLine.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Text = "NO")
+            NoRow.Checked = True
+            Assert.False(NoRow.Checked)
             Assert.True(Main.SearchForUnavailableSensorsOnlyToolStripMenuItem.Available)
             Assert.True(Main.SearchAgainForAllSensorsToolStripMenuItem.Available)
 
@@ -150,6 +154,29 @@ Public Class SensorJobTests
             Assert.Equal(0, M3.CodeModule.colSensorsUnavailable.Count)
             Assert.Equal(2, M3Communication.MaxTries)
             Assert.False(Main.SearchForUnavailableSensorsOnlyToolStripMenuItem.Available)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchWorksAgainOnceAStoppedPortIsBack()
+        Using S As New SimulatedSensors(E6 & ":51")
+            UseSettings(SimulatedSensors.HostTty)
+            ShowMain()
+            Main.SearchForSensorsToolStripMenuItem.PerformClick()      ' the port is open from here on
+            Dim Messages As New List(Of String)
+            Dim Search = Sub() WithDialogs(Sub() Main.SearchForSensorsToolStripMenuItem.PerformClick(),
+                                           Sub(W)
+                                               If Not IsMessageBox(W) Then Exit Sub
+                                               Messages.Add(CStr(W.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(W)))
+                                               W.DialogResult = DialogResult.No      ' no retry
+                                           End Sub)
+            S.Stop()
+            Search()
+            Assert.StartsWith("Serial port " & SimulatedSensors.HostTty & " failed", Messages.Single())
+            S.Start()
+            Search()
+            Assert.Single(Messages)
+            Assert.Equal({"yes|" & MacE6}, Rows())
         End Using
     End Sub
 

@@ -85,6 +85,35 @@ Public Class SensorToolTests
         End Using
     End Sub
 
+    ' Job 10: Abort during a 1-cycle acquisition (which reads the high EEPROM after the blocks)
+    ' stops it the same way: chart blanked, nothing raised while the chart is drawn.
+    <Fact>
+    Public Sub WaveformAbortedDuringOneCycleAcquisition()
+        Using S As New SimulatedSensors("0013A200404BAEE6:51")
+            Dim F As frmM3Sensor = OpenWindow(MAC6)
+            F.TabControl1.SelectedTab = F.tabWaveform
+            F.cboWaveformCycles.SelectedItem = "1"
+            Dim Errors As New List(Of Exception)
+            Dim Handler As Threading.ThreadExceptionEventHandler = Sub(o, e) Errors.Add(e.Exception)
+            AddHandler Application.ThreadException, Handler    ' where the program's own handler sees it
+            Try
+                Dim T As New Windows.Forms.Timer With {.Interval = 500}
+                AddHandler T.Tick, Sub()
+                                       T.Stop()
+                                       F.btnAbort1.PerformClick()
+                                   End Sub
+                T.Start()
+                F.btnRefreshChart.PerformClick()
+                Application.DoEvents()
+            Finally
+                RemoveHandler Application.ThreadException, Handler
+            End Try
+            Assert.Empty(Errors)
+            Assert.False(M3Communication.AbortComm)
+            Assert.True(F.Sensor.WaveformData.All(Function(b) b = 0))
+        End Using
+    End Sub
+
     ' Job 11: a bundled image and a *.bin file whose name holds no version (frmWhatVersionFW)
     ' programmed after the confirmation; Keep Radio Awake acknowledged.
     <Fact>
