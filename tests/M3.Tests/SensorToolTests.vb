@@ -72,17 +72,22 @@ Public Class SensorToolTests
             Assert.Equal(2.0F, Sensor.WaveformChart.Zoom)
             Assert.Equal(FullScale / 2, Sensor.WaveformChart.XMax, 3)
 
-            Dim T As New Windows.Forms.Timer With {.Interval = 500}
-            AddHandler T.Tick, Sub()
-                                   T.Stop()
-                                   F.btnAbort1.PerformClick()
-                               End Sub
-            T.Start()
-            F.btnRefreshChart.PerformClick()
+            ClickThenLater(F.btnRefreshChart, F.btnAbort1, 500)
             Assert.False(M3Communication.AbortComm)
             Assert.True(Sensor.WaveformData.All(Function(b) b = 0))
             Assert.True(F.btnRefreshChart.Enabled)
         End Using
+    End Sub
+
+    ''' <summary>Clicks First and, Ms ms into its work, Later (Abort, Stop Waiting).</summary>
+    Private Shared Sub ClickThenLater(ByVal First As Button, ByVal Later As Button, ByVal Ms As Integer)
+        Dim T As New Windows.Forms.Timer With {.Interval = Ms}
+        AddHandler T.Tick, Sub()
+                               T.Stop()
+                               Later.PerformClick()
+                           End Sub
+        T.Start()
+        First.PerformClick()
     End Sub
 
     ' Job 10: Abort during a 1-cycle acquisition (which reads the high EEPROM after the blocks)
@@ -97,13 +102,7 @@ Public Class SensorToolTests
             Dim Handler As Threading.ThreadExceptionEventHandler = Sub(o, e) Errors.Add(e.Exception)
             AddHandler Application.ThreadException, Handler    ' where the program's own handler sees it
             Try
-                Dim T As New Windows.Forms.Timer With {.Interval = 500}
-                AddHandler T.Tick, Sub()
-                                       T.Stop()
-                                       F.btnAbort1.PerformClick()
-                                   End Sub
-                T.Start()
-                F.btnRefreshChart.PerformClick()
+                ClickThenLater(F.btnRefreshChart, F.btnAbort1, 500)
                 Application.DoEvents()
             Finally
                 RemoveHandler Application.ThreadException, Handler
@@ -284,13 +283,7 @@ Public Class SensorToolTests
 
             ' manual frame: misc info; the reply is listed byte by byte until Stop Waiting
             F.txtManualBytesOut.Text = "1 251 5 100"
-            Dim T As New Windows.Forms.Timer With {.Interval = 700}
-            AddHandler T.Tick, Sub()
-                                   T.Stop()
-                                   F.btnStopWaiting.PerformClick()
-                               End Sub
-            T.Start()
-            F.btnSend.PerformClick()
+            ClickThenLater(F.btnSend, F.btnStopWaiting, 700)
             Assert.Equal({"0", "19", "162", "0", "64", "75", "174", "230", "1", "251", "5", "100", "101"},
                          F.lstBytesSent.Items.Cast(Of String).ToArray())
             Assert.Equal(18, F.lstBytesBack.Items.Count)                  ' MAC + 10-byte reply
@@ -339,13 +332,7 @@ Public Class SensorToolTests
             F.cbUseThisMac.Checked = True
             F.txtManualMac.Text = MAC6
             F.txtManualBytesOut.Text = "1 251 8 35 32 0 4"
-            Dim T As New Windows.Forms.Timer With {.Interval = 700}
-            AddHandler T.Tick, Sub()
-                                   T.Stop()
-                                   F.btnStopWaiting.PerformClick()
-                               End Sub
-            T.Start()
-            F.btnSendCommand.PerformClick()
+            ClickThenLater(F.btnSendCommand, F.btnStopWaiting, 700)
             Assert.Equal("75", F.lstBytesSent.Items(15))           ' checksum (1+251+8+35+32+4) And 255
             ' MAC(8) + IDTag, HostID, 12, 35, 32, 0, 4, four bytes of UserDescription (spaces), checksum
             Assert.Equal(20, F.lstBytesBack.Items.Count)
