@@ -491,8 +491,7 @@ Partial Public Class frmM3Sensor
 
         'Clear listView screen
         '
-        lvHistoryViewer.Clear()
-        InitHistoryViewer()         'make sure column headers are still present & do not need to reload during paging event
+        ClearHistoryInPC()          'the history to be saved too; column headers are rebuilt
 
         ' History restarts as one zeroed column. RecordsRetrieved is 0, so the first kept record
         ' overwrites that column.

@@ -269,11 +269,13 @@ Public Class SensorJobTests
                             If IsMessageBox(W) Then Captions.Add(W.Text) : W.DialogResult = DialogResult.Yes
                         End Sub)
             Assert.Equal(0, F.lvHistoryViewer.Items.Count)
+            F.btnAcquireDataDontStore.PerformClick()        ' one unstored row, gone with the empty history
             WithDialogs(Sub() F.btnGetHistory.PerformClick(),
                         Sub(W)
                             If IsMessageBox(W) Then Captions.Add(W.Text) : W.Close()
                         End Sub)
             Assert.Equal({"User Action Verification", "Empty Data History"}, Captions)
+            Assert.Empty(F.Sensor.StatusData1D)             ' what Save Sensor to File writes
             F.Hide()
         End Using
     End Sub

@@ -90,8 +90,9 @@ Public Class SensorToolTests
         First.PerformClick()
     End Sub
 
-    ' Job 10: Abort during a 1-cycle acquisition (which reads the high EEPROM after the blocks)
-    ' stops it the same way: chart blanked, nothing raised while the chart is drawn.
+    ' Job 10: Abort during a 1-cycle acquisition (which reads the high EEPROM after the blocks),
+    ' in the blocks or in that read, stops it the same way: chart blanked, nothing raised while
+    ' the chart is drawn.
     <Fact>
     Public Sub WaveformAbortedDuringOneCycleAcquisition()
         Using S As New SimulatedSensors("0013A200404BAEE6:51")
@@ -103,6 +104,10 @@ Public Class SensorToolTests
             AddHandler Application.ThreadException, Handler    ' where the program's own handler sees it
             Try
                 ClickThenLater(F.btnRefreshChart, F.btnAbort1, 500)
+                Application.DoEvents()
+                F.btnRefreshChart.PerformClick()
+                M3Communication.AbortComm = True            ' Abort lands in the high EEPROM read,
+                F.DrawWaveform()                            ' then the chart is drawn, as there
                 Application.DoEvents()
             Finally
                 RemoveHandler Application.ThreadException, Handler
