@@ -124,6 +124,9 @@ Public Class ProductionTests
                 Assert.True(Directory.Exists(Path.Combine(W.Folder, "C:\M3\DataBase\Support\SensorFiles")))
             Finally
                 If Not Prog.HasExited Then Prog.Kill()
+                ' gone from the screen before Dispose puts the pointer back: Mono's pointer query
+                ' loops on an X error when the window under the pointer vanishes during it
+                W.WaitFor(Function() ProgramTests.Windows(Title).Length = 0, 10)
             End Try
         End Using
     End Sub
