@@ -405,12 +405,15 @@ PrintLabelTryAgain2:
             DoEvents()
         End While
         frmMB2.Visible = False
-        ' If more than one flag is set, Yes wins, then No, then Ok, then Cancel.
-        If frmMB2.Yes Then Return MsgBoxResult.Yes
-        If frmMB2.No Then Return MsgBoxResult.No
-        If frmMB2.Ok Then Return MsgBoxResult.Ok
-        If frmMB2.Cancel Then Return MsgBoxResult.Cancel
-        frmMB2.Dispose()
+        Try
+            ' If more than one flag is set, Yes wins, then No, then Ok, then Cancel.
+            If frmMB2.Yes Then Return MsgBoxResult.Yes
+            If frmMB2.No Then Return MsgBoxResult.No
+            If frmMB2.Ok Then Return MsgBoxResult.Ok
+            If frmMB2.Cancel Then Return MsgBoxResult.Cancel
+        Finally
+            frmMB2.Dispose()
+        End Try
     End Function
 
     Public Sub MouseOkOnlyMsgBox(Optional ByVal Prompt As String = "",
@@ -425,6 +428,7 @@ PrintLabelTryAgain2:
         frmMB2.ActiveControl = frmMB2.btnOk
         frmMB2.OkOnly = True
         frmMB2.ShowDialog()
+        frmMB2.Dispose()
     End Sub
 
     ''' <summary>
@@ -717,6 +721,7 @@ ReadControlFileTryAgainConnErr:
                 M3ProductionControlVersion = Lines(1)
             End If
         End While
+        SRCF.Dispose()
         ' Each file is checked on its own, so the first file read must already supply a valid
         ' ReferenceSensorMAC. Later files may omit it because the value persists.
         If ReferenceSensorMAC <> "" Then
@@ -847,6 +852,7 @@ ReadControlFileTryAgainConnErr:
                 XbeeProgrammerPath = Lines(1)
             End If
         End While
+        SRCF.Dispose()
         If ReferenceSensorMAC <> "" Then
             Try
                 For L = 3 To 21 Step 3
@@ -1731,15 +1737,31 @@ Exit4:
         ' Each wait has no time limit; it returns only when the file is gone.
         While System.IO.File.Exists(PM3_P_Path)
             DoEvents()
+            Try
+                System.IO.File.Delete(PM3_P_Path)
+            Catch ex As Exception
+            End Try
         End While
         While System.IO.File.Exists(PM3_E_Path)
             DoEvents()
+            Try
+                System.IO.File.Delete(PM3_E_Path)
+            Catch ex As Exception
+            End Try
         End While
         While System.IO.File.Exists(PM3_I_Path)
             DoEvents()
+            Try
+                System.IO.File.Delete(PM3_I_Path)
+            Catch ex As Exception
+            End Try
         End While
         While System.IO.File.Exists(PM3_C_Path)
             DoEvents()
+            Try
+                System.IO.File.Delete(PM3_C_Path)
+            Catch ex As Exception
+            End Try
         End While
     End Sub
     ''' <summary>
