@@ -311,12 +311,15 @@ Module DataBase
         ' header rows would never be written.
         If System.IO.File.Exists(DatabaseFileDestinationFullPath) Then FileExists = True
         DBW = New System.IO.StreamWriter(DatabaseFileDestinationFullPath, True)
-        DBW.AutoFlush = True
-        ' Header rows go only into a new file. An existing file keeps its old headers even if the
-        ' columns change.
-        If Not FileExists Then DBW.WriteLine(HeaderRows)
-        DBW.WriteLine(DataBaseLineForFile)
-        DBW.Dispose()
+        Try
+            DBW.AutoFlush = True
+            ' Header rows go only into a new file. An existing file keeps its old headers even if the
+            ' columns change.
+            If Not FileExists Then DBW.WriteLine(HeaderRows)
+            DBW.WriteLine(DataBaseLineForFile)
+        Finally
+            DBW.Dispose()
+        End Try
     End Sub
 
 
@@ -707,105 +710,108 @@ Module DataBase
         ' The limits file must exist at this fixed path, or the StreamReader throws before any
         ' limit is read.
         SR = New IO.StreamReader("C:\M3\ProductionFilesRequired\ProductionLimits-Test.txt")
-        While Not SR.EndOfStream                        ' While not end of file
-            T = SR.ReadLine                             ' read the next line into T.
-            ' The For bound is evaluated once, so the loop still runs to the original length after
-            ' T is cut. Mid$ past the end returns "", so the extra passes match nothing. Cutting
-            ' at the first "#" removes every later "#" with it.
-            For I = 1 To Len(T)                         ' If line contains a comment character (#) strip off all characters from the # to the end of the line.
-                If Mid$(T, I, 1) = "#" Then
-                    T = Mid$(T, 1, I - 1)
-                End If
-            Next
-            For I = 1 To Len(T)                         ' Remove all spaces and tabs.
-                If Mid$(T, I, 1) = " " Or Mid$(T, I, 1) = vbTab Then
-                    T = Mid$(T, 1, I - 1) & Mid$(T, I + 1, Len(T) - I)
-                    I = I - 1
-                End If
-            Next
-            ' A line must hold at most one equals sign. A second one makes the text after the
-            ' first one non-numeric, so CInt throws. For example, "A=B=3" fails at CInt("B=3").
-            For I = 1 To Len(T)                         ' Find the equals sign. Extract before equals into TName. and value after equals to TValue.
-                If Mid$(T, I, 1) = "=" Then
-                    TName = Mid$(T, 1, I - 1)
-                    ' CInt rounds a fractional value to the nearest even integer: "2.5" gives 2
-                    ' and "3.5" gives 4. An empty or non-numeric value, as in "MinRange150=",
-                    ' throws and the exception leaves this sub.
-                    TValue = CInt(Mid$(T, I + 1, Len(T) - I))
-                End If
-            Next
-            ' Names not listed here are ignored. A limit missing from the file keeps the value it
-            ' already held: 0 on the first load, or the earlier value on a reload.
-            Select Case TName                           ' Put value into the correct variable.
-                Case "MinRange150" : xxMinRange150 = TValue
-                Case "MaxRange150" : xxMaxRange150 = TValue
-                Case "RingLowGainSample150" : xxRingLowGainSample150 = TValue
-                Case "RingLowGainMaxA2D150" : xxRingLowGainMaxA2D150 = TValue
-                Case "SignalStrengthLowGainStartSample150" : xxSignalStrengthLowGainStartSample150 = TValue
-                Case "SignalStrengthLowGainEndSample150" : xxSignalStrengthLowGainEndSample150 = TValue
-                Case "SignalStrengthLowGainMinA2D150" : xxSignalStrengthLowGainMinA2D150 = TValue
-                Case "SignalStrengthLowGainMaxA2D150" : xxSignalStrengthLowGainMaxA2D150 = TValue
-                Case "BaselineLowGainStartSample150" : xxBaselineLowGainStartSample150 = TValue
-                Case "BaselineLowGainEndSample150" : xxBaselineLowGainEndSample150 = TValue
-                Case "BaselineLowGainMinA2D150" : xxBaselineLowGainMinA2D150 = TValue
-                Case "BaselineLowGainMaxA2D150" : xxBaselineLowGainMaxA2D150 = TValue
-                Case "RingHighGainSample150" : xxRingHighGainSample150 = TValue
-                Case "RingHighGainMaxA2D150" : xxRingHighGainMaxA2D150 = TValue
-                Case "SignalStrengthHighGainStartSample150" : xxSignalStrengthHighGainStartSample150 = TValue
-                Case "SignalStrengthHighGainEndSample150" : xxSignalStrengthHighGainEndSample150 = TValue
-                Case "SignalStrengthHighGainMinA2D150" : xxSignalStrengthHighGainMinA2D150 = TValue
-                Case "SignalStrengthHighGainMaxA2D150" : xxSignalStrengthHighGainMaxA2D150 = TValue
-                Case "BaselineHighGainStartSample150" : xxBaselineHighGainStartSample150 = TValue
-                Case "BaselineHighGainEndSample150" : xxBaselineHighGainEndSample150 = TValue
-                Case "BaselineHighGainMinA2D150" : xxBaselineHighGainMinA2D150 = TValue
-                Case "BaselineHighGainMaxA2D150" : xxBaselineHighGainMaxA2D150 = TValue
-                Case "MinRange95" : xxMinRange95 = TValue
-                Case "MaxRange95" : xxMaxRange95 = TValue
-                Case "RingLowGainSample95" : xxRingLowGainSample95 = TValue
-                Case "RingLowGainMaxA2D95" : xxRingLowGainMaxA2D95 = TValue
-                Case "SignalStrengthLowGainStartSample95" : xxSignalStrengthLowGainStartSample95 = TValue
-                Case "SignalStrengthLowGainEndSample95" : xxSignalStrengthLowGainEndSample95 = TValue
-                Case "SignalStrengthLowGainMinA2D95" : xxSignalStrengthLowGainMinA2D95 = TValue
-                Case "SignalStrengthLowGainMaxA2D95" : xxSignalStrengthLowGainMaxA2D95 = TValue
-                Case "BaselineLowGainStartSample95" : xxBaselineLowGainStartSample95 = TValue
-                Case "BaselineLowGainEndSample95" : xxBaselineLowGainEndSample95 = TValue
-                Case "BaselineLowGainMinA2D95" : xxBaselineLowGainMinA2D95 = TValue
-                Case "BaselineLowGainMaxA2D95" : xxBaselineLowGainMaxA2D95 = TValue
-                Case "RingHighGainSample95" : xxRingHighGainSample95 = TValue
-                Case "RingHighGainMaxA2D95" : xxRingHighGainMaxA2D95 = TValue
-                Case "SignalStrengthHighGainStartSample95" : xxSignalStrengthHighGainStartSample95 = TValue
-                Case "SignalStrengthHighGainEndSample95" : xxSignalStrengthHighGainEndSample95 = TValue
-                Case "SignalStrengthHighGainMinA2D95" : xxSignalStrengthHighGainMinA2D95 = TValue
-                Case "SignalStrengthHighGainMaxA2D95" : xxSignalStrengthHighGainMaxA2D95 = TValue
-                Case "BaselineHighGainStartSample95" : xxBaselineHighGainStartSample95 = TValue
-                Case "BaselineHighGainEndSample95" : xxBaselineHighGainEndSample95 = TValue
-                Case "BaselineHighGainMinA2D95" : xxBaselineHighGainMinA2D95 = TValue
-                Case "BaselineHighGainMaxA2D95" : xxBaselineHighGainMaxA2D95 = TValue
-                Case "MinRange50" : xxMinRange50 = TValue
-                Case "MaxRange50" : xxMaxRange50 = TValue
-                Case "RingLowGainSample50" : xxRingLowGainSample50 = TValue
-                Case "RingLowGainMaxA2D50" : xxRingLowGainMaxA2D50 = TValue
-                Case "SignalStrengthLowGainStartSample50" : xxSignalStrengthLowGainStartSample50 = TValue
-                Case "SignalStrengthLowGainEndSample50" : xxSignalStrengthLowGainEndSample50 = TValue
-                Case "SignalStrengthLowGainMinA2D50" : xxSignalStrengthLowGainMinA2D50 = TValue
-                Case "SignalStrengthLowGainMaxA2D50" : xxSignalStrengthLowGainMaxA2D50 = TValue
-                Case "BaselineLowGainStartSample50" : xxBaselineLowGainStartSample50 = TValue
-                Case "BaselineLowGainEndSample50" : xxBaselineLowGainEndSample50 = TValue
-                Case "BaselineLowGainMinA2D50" : xxBaselineLowGainMinA2D50 = TValue
-                Case "BaselineLowGainMaxA2D50" : xxBaselineLowGainMaxA2D50 = TValue
-                Case "RingHighGainSample50" : xxRingHighGainSample50 = TValue
-                Case "RingHighGainMaxA2D50" : xxRingHighGainMaxA2D50 = TValue
-                Case "SignalStrengthHighGainStartSample50" : xxSignalStrengthHighGainStartSample50 = TValue
-                Case "SignalStrengthHighGainEndSample50" : xxSignalStrengthHighGainEndSample50 = TValue
-                Case "SignalStrengthHighGainMinA2D50" : xxSignalStrengthHighGainMinA2D50 = TValue
-                Case "SignalStrengthHighGainMaxA2D50" : xxSignalStrengthHighGainMaxA2D50 = TValue
-                Case "BaselineHighGainStartSample50" : xxBaselineHighGainStartSample50 = TValue
-                Case "BaselineHighGainEndSample50" : xxBaselineHighGainEndSample50 = TValue
-                Case "BaselineHighGainMinA2D50" : xxBaselineHighGainMinA2D50 = TValue
-                Case "BaselineHighGainMaxA2D50" : xxBaselineHighGainMaxA2D50 = TValue
-            End Select
-        End While
-        SR.Close()
+        Try
+            While Not SR.EndOfStream                        ' While not end of file
+                T = SR.ReadLine                             ' read the next line into T.
+                ' The For bound is evaluated once, so the loop still runs to the original length after
+                ' T is cut. Mid$ past the end returns "", so the extra passes match nothing. Cutting
+                ' at the first "#" removes every later "#" with it.
+                For I = 1 To Len(T)                         ' If line contains a comment character (#) strip off all characters from the # to the end of the line.
+                    If Mid$(T, I, 1) = "#" Then
+                        T = Mid$(T, 1, I - 1)
+                    End If
+                Next
+                For I = 1 To Len(T)                         ' Remove all spaces and tabs.
+                    If Mid$(T, I, 1) = " " Or Mid$(T, I, 1) = vbTab Then
+                        T = Mid$(T, 1, I - 1) & Mid$(T, I + 1, Len(T) - I)
+                        I = I - 1
+                    End If
+                Next
+                ' A line must hold at most one equals sign. A second one makes the text after the
+                ' first one non-numeric, so CInt throws. For example, "A=B=3" fails at CInt("B=3").
+                For I = 1 To Len(T)                         ' Find the equals sign. Extract before equals into TName. and value after equals to TValue.
+                    If Mid$(T, I, 1) = "=" Then
+                        TName = Mid$(T, 1, I - 1)
+                        ' CInt rounds a fractional value to the nearest even integer: "2.5" gives 2
+                        ' and "3.5" gives 4. An empty or non-numeric value, as in "MinRange150=",
+                        ' throws and the exception leaves this sub.
+                        TValue = CInt(Mid$(T, I + 1, Len(T) - I))
+                    End If
+                Next
+                ' Names not listed here are ignored. A limit missing from the file keeps the value it
+                ' already held: 0 on the first load, or the earlier value on a reload.
+                Select Case TName                           ' Put value into the correct variable.
+                    Case "MinRange150" : xxMinRange150 = TValue
+                    Case "MaxRange150" : xxMaxRange150 = TValue
+                    Case "RingLowGainSample150" : xxRingLowGainSample150 = TValue
+                    Case "RingLowGainMaxA2D150" : xxRingLowGainMaxA2D150 = TValue
+                    Case "SignalStrengthLowGainStartSample150" : xxSignalStrengthLowGainStartSample150 = TValue
+                    Case "SignalStrengthLowGainEndSample150" : xxSignalStrengthLowGainEndSample150 = TValue
+                    Case "SignalStrengthLowGainMinA2D150" : xxSignalStrengthLowGainMinA2D150 = TValue
+                    Case "SignalStrengthLowGainMaxA2D150" : xxSignalStrengthLowGainMaxA2D150 = TValue
+                    Case "BaselineLowGainStartSample150" : xxBaselineLowGainStartSample150 = TValue
+                    Case "BaselineLowGainEndSample150" : xxBaselineLowGainEndSample150 = TValue
+                    Case "BaselineLowGainMinA2D150" : xxBaselineLowGainMinA2D150 = TValue
+                    Case "BaselineLowGainMaxA2D150" : xxBaselineLowGainMaxA2D150 = TValue
+                    Case "RingHighGainSample150" : xxRingHighGainSample150 = TValue
+                    Case "RingHighGainMaxA2D150" : xxRingHighGainMaxA2D150 = TValue
+                    Case "SignalStrengthHighGainStartSample150" : xxSignalStrengthHighGainStartSample150 = TValue
+                    Case "SignalStrengthHighGainEndSample150" : xxSignalStrengthHighGainEndSample150 = TValue
+                    Case "SignalStrengthHighGainMinA2D150" : xxSignalStrengthHighGainMinA2D150 = TValue
+                    Case "SignalStrengthHighGainMaxA2D150" : xxSignalStrengthHighGainMaxA2D150 = TValue
+                    Case "BaselineHighGainStartSample150" : xxBaselineHighGainStartSample150 = TValue
+                    Case "BaselineHighGainEndSample150" : xxBaselineHighGainEndSample150 = TValue
+                    Case "BaselineHighGainMinA2D150" : xxBaselineHighGainMinA2D150 = TValue
+                    Case "BaselineHighGainMaxA2D150" : xxBaselineHighGainMaxA2D150 = TValue
+                    Case "MinRange95" : xxMinRange95 = TValue
+                    Case "MaxRange95" : xxMaxRange95 = TValue
+                    Case "RingLowGainSample95" : xxRingLowGainSample95 = TValue
+                    Case "RingLowGainMaxA2D95" : xxRingLowGainMaxA2D95 = TValue
+                    Case "SignalStrengthLowGainStartSample95" : xxSignalStrengthLowGainStartSample95 = TValue
+                    Case "SignalStrengthLowGainEndSample95" : xxSignalStrengthLowGainEndSample95 = TValue
+                    Case "SignalStrengthLowGainMinA2D95" : xxSignalStrengthLowGainMinA2D95 = TValue
+                    Case "SignalStrengthLowGainMaxA2D95" : xxSignalStrengthLowGainMaxA2D95 = TValue
+                    Case "BaselineLowGainStartSample95" : xxBaselineLowGainStartSample95 = TValue
+                    Case "BaselineLowGainEndSample95" : xxBaselineLowGainEndSample95 = TValue
+                    Case "BaselineLowGainMinA2D95" : xxBaselineLowGainMinA2D95 = TValue
+                    Case "BaselineLowGainMaxA2D95" : xxBaselineLowGainMaxA2D95 = TValue
+                    Case "RingHighGainSample95" : xxRingHighGainSample95 = TValue
+                    Case "RingHighGainMaxA2D95" : xxRingHighGainMaxA2D95 = TValue
+                    Case "SignalStrengthHighGainStartSample95" : xxSignalStrengthHighGainStartSample95 = TValue
+                    Case "SignalStrengthHighGainEndSample95" : xxSignalStrengthHighGainEndSample95 = TValue
+                    Case "SignalStrengthHighGainMinA2D95" : xxSignalStrengthHighGainMinA2D95 = TValue
+                    Case "SignalStrengthHighGainMaxA2D95" : xxSignalStrengthHighGainMaxA2D95 = TValue
+                    Case "BaselineHighGainStartSample95" : xxBaselineHighGainStartSample95 = TValue
+                    Case "BaselineHighGainEndSample95" : xxBaselineHighGainEndSample95 = TValue
+                    Case "BaselineHighGainMinA2D95" : xxBaselineHighGainMinA2D95 = TValue
+                    Case "BaselineHighGainMaxA2D95" : xxBaselineHighGainMaxA2D95 = TValue
+                    Case "MinRange50" : xxMinRange50 = TValue
+                    Case "MaxRange50" : xxMaxRange50 = TValue
+                    Case "RingLowGainSample50" : xxRingLowGainSample50 = TValue
+                    Case "RingLowGainMaxA2D50" : xxRingLowGainMaxA2D50 = TValue
+                    Case "SignalStrengthLowGainStartSample50" : xxSignalStrengthLowGainStartSample50 = TValue
+                    Case "SignalStrengthLowGainEndSample50" : xxSignalStrengthLowGainEndSample50 = TValue
+                    Case "SignalStrengthLowGainMinA2D50" : xxSignalStrengthLowGainMinA2D50 = TValue
+                    Case "SignalStrengthLowGainMaxA2D50" : xxSignalStrengthLowGainMaxA2D50 = TValue
+                    Case "BaselineLowGainStartSample50" : xxBaselineLowGainStartSample50 = TValue
+                    Case "BaselineLowGainEndSample50" : xxBaselineLowGainEndSample50 = TValue
+                    Case "BaselineLowGainMinA2D50" : xxBaselineLowGainMinA2D50 = TValue
+                    Case "BaselineLowGainMaxA2D50" : xxBaselineLowGainMaxA2D50 = TValue
+                    Case "RingHighGainSample50" : xxRingHighGainSample50 = TValue
+                    Case "RingHighGainMaxA2D50" : xxRingHighGainMaxA2D50 = TValue
+                    Case "SignalStrengthHighGainStartSample50" : xxSignalStrengthHighGainStartSample50 = TValue
+                    Case "SignalStrengthHighGainEndSample50" : xxSignalStrengthHighGainEndSample50 = TValue
+                    Case "SignalStrengthHighGainMinA2D50" : xxSignalStrengthHighGainMinA2D50 = TValue
+                    Case "SignalStrengthHighGainMaxA2D50" : xxSignalStrengthHighGainMaxA2D50 = TValue
+                    Case "BaselineHighGainStartSample50" : xxBaselineHighGainStartSample50 = TValue
+                    Case "BaselineHighGainEndSample50" : xxBaselineHighGainEndSample50 = TValue
+                    Case "BaselineHighGainMinA2D50" : xxBaselineHighGainMinA2D50 = TValue
+                    Case "BaselineHighGainMaxA2D50" : xxBaselineHighGainMaxA2D50 = TValue
+                End Select
+            End While
+        Finally
+            SR.Close()
+        End Try
         I = xxMinRange150
         I = xxMaxRange150
         I = xxRingLowGainSample150
