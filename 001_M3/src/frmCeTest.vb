@@ -121,7 +121,6 @@ Partial Public Class frmCeTest
                 Exit Sub
             End If
         End If
-        If OpenFileWriterIf() = False Then Exit Sub
         ' The sensor search runs only once. Later tests reuse the same sensor.
         If TestSensor Is Nothing Then
             frmMain.SearchForSensorsExec(False)
@@ -139,8 +138,9 @@ Partial Public Class frmCeTest
                 Exit Sub
             End If
             TestSensor = colSensors.Item(1)
-            lblMac.Text = TestSensor.MACstring
         End If
+        lblMac.Text = TestSensor.MACstring
+        If OpenFileWriterIf() = False Then Exit Sub
         lblDataStoragePath.Text = "Current Data Storage Path:"
         lblDataStoragePath.Refresh()
         Dim Header As String = CeFileHeader
@@ -148,6 +148,7 @@ Partial Public Class frmCeTest
         Header &=  TestSensor.MACstring & "," & Today
         RecordToFile(Header)
         btnEndTest.Enabled = True
+        btnStartTest.Enabled = False
         btnEndTest.Focus()
         ' RunCeTest does not return until AbortTest is set, so this handler stays on the stack for
         ' the whole test.
@@ -171,6 +172,7 @@ Partial Public Class frmCeTest
         End Try
         If FcMessage Then Message(FullFilePath & " file closed.")
         btnEndTest.Enabled = False
+        btnStartTest.Enabled = True
         ShowNextFilePath()
     End Sub
 
