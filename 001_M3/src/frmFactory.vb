@@ -31,7 +31,7 @@ Public Class frmFactory
         '' End Mac
 
         MacFromList = txtManualBytesOut.Text
-        Dim arrByteCmd As String() = MacFromList.Split(New Char() {" "c})
+        Dim arrByteCmd As String() = MacFromList.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
         Dim Checksum As Integer = 0
         For I = 0 To arrByteCmd.GetUpperBound(0)
             Dim B As Byte
@@ -100,7 +100,7 @@ Public Class frmFactory
         btnStopWaiting.Visible = False
     End Sub
     Private Sub txtManualMac_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtManualMac.TextChanged
-        btnSendCommand.Enabled = True
+        btnSendCommand.Enabled = cbUseThisMac.Checked OrElse lstMacs.SelectedIndex <> -1
     End Sub
 
     Private Sub cbUseThisMac_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbUseThisMac.CheckedChanged
