@@ -109,7 +109,7 @@ Public Class frmMain
 
     Private Sub ReInitSensor(ByVal MAC As String)
         ' Construction is attempted up to mxwtms + 1 = 3 times. If all attempts fail, NewSensor
-        ' stays Nothing and the method returns without listing the MAC anywhere.
+        ' stays Nothing and the MAC is listed as unavailable.
         Dim wtms As Integer = 0
         Dim mxwtms As Integer = 2
         Dim NewSensor As M3Sensor
@@ -139,7 +139,10 @@ Public Class frmMain
             End Try
             Exit Do
         Loop
-        If NewSensor Is Nothing Then Exit Sub
+        If NewSensor Is Nothing Then
+            colSensorsUnavailable.Add(MAC, MAC, , )
+            Exit Sub
+        End If
 
 
         If Not NewSensor.Available Or wtms > mxwtms Then
@@ -293,6 +296,7 @@ Public Class frmMain
                     colSensorOffLine.Add(frm)
                 End If
                 frm.Visible = False
+                If Not Unavailable AndAlso Not CType(frm, frmM3Sensor).Sensor.OffLine Then frm.Dispose()
             End If
         Next
 
@@ -369,11 +373,12 @@ TryAgain:
         If FactoryVersion Then
             Try
                 frmFactory.lstMacs.Items.Clear()
-                ' If DiscoveredSensorMACs is Nothing, this loop throws and the unavailable MACs
-                ' are not listed either.
-                For Each mac In DiscoveredSensorMACs
-                    frmFactory.lstMacs.Items.Add(mac)
-                Next
+                ' If DiscoveredSensorMACs is Nothing, only the unavailable MACs are listed.
+                If DiscoveredSensorMACs IsNot Nothing Then
+                    For Each mac In DiscoveredSensorMACs
+                        frmFactory.lstMacs.Items.Add(mac)
+                    Next
+                End If
 
                 For Each mac In colSensorsUnavailable
                     frmFactory.lstMacs.Items.Add(mac)
@@ -607,6 +612,9 @@ SensorDiscoveryFailure:
                 Catch ex As Exception
                     msg = Err.Description
                     newsensor = Nothing
+                    If Not Unavailable Then
+                        colSensorsUnavailable.Add(mac, mac, , )
+                    End If
                 End Try
 
                 If Not newsensor Is Nothing Then
