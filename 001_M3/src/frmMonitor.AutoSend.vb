@@ -19,16 +19,6 @@ Public Class frmMonitorAutoSend
     Dim SavePathInSettings As Boolean = True
 
     Private Sub frmMonitorAutoSend_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Must come first: unchecking runs cbSaveData_CheckedChanged, which aborts the receive
-        ' loop, removes the event handlers and closes the port before the stream writers are
-        ' closed.
-        cbSaveData.Checked = False
-        M3Communication.CloseStreamWriters()
-        Try
-            lblBytesReceived.Dispose()
-        Catch ex As Exception
-
-        End Try
         If M3Communication.MonitorComm Then
             Dim DiscardedBytes As String
             Try
@@ -50,6 +40,15 @@ Public Class frmMonitorAutoSend
 
             End Try
         End If
+        ' Must come before the stream writers are closed: unchecking runs cbSaveData_CheckedChanged,
+        ' which aborts the receive loop, removes the event handlers and closes the port.
+        cbSaveData.Checked = False
+        M3Communication.CloseStreamWriters()
+        Try
+            lblBytesReceived.Dispose()
+        Catch ex As Exception
+
+        End Try
     End Sub
 
     Private Sub frmMonitorAutoSend_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -60,8 +59,8 @@ Public Class frmMonitorAutoSend
         lblBytesReceived = New MyLabel
         lblBytesReceived.TextAlign = lblBR.TextAlign
         ' Centers the new label on lblBR. CInt rounds halves to even, e.g. Top 10 and Height 19
-        ' gives 10 - CInt(9.5) = 0, plus half the new label's height.
-        lblBytesReceived.Top = lblBR.Top - CInt(lblBR.Height / 2) + CInt(lblBytesReceived.Height / 2)
+        ' gives 10 + CInt(9.5) = 20, minus half the new label's height.
+        lblBytesReceived.Top = lblBR.Top + CInt(lblBR.Height / 2) - CInt(lblBytesReceived.Height / 2)
         lblBytesReceived.Left = lblBR.Left + lblBR.Width + 10
         lblBytesReceived.AutoSize = True
         lblBytesReceived.BackColor = Color.White
