@@ -729,14 +729,14 @@ L0:     ' Error handler -- display unrecoverable error message
         'Even though the following properties are not used in the low frequency product
         'they are validated to verify proper EEPROM operation
         If FactoryVersion Then
-            ' RangeCal is compared only in the factory build, the only build in which
-            ' FactoryDefaultsToSensor resets it.
+            ' RangeCal and HourSleepValue are compared only in the factory build, the only build
+            ' in which FactoryDefaultsToSensor resets them.
             CheckDefaultsCode = UutSensor.RangeCalPS.Address
             If UutSensor.RangeCal <> UutSensor.RangeCalPS.DefaultValue Then Exit Function
-        End If
 
-        CheckDefaultsCode = UutSensor.HourSleepValuePS.Address
-        If UutSensor.HourSleepValue <> UutSensor.HourSleepValuePS.DefaultValue Then Exit Function
+            CheckDefaultsCode = UutSensor.HourSleepValuePS.Address
+            If UutSensor.HourSleepValue <> UutSensor.HourSleepValuePS.DefaultValue Then Exit Function
+        End If
 
 
         CheckDefaultsCode = 0
@@ -2163,6 +2163,7 @@ TryAgain:
                 pd.Print()
             Catch
                 Application.DoEvents()
+                Throw
             Finally
                 pd.Dispose()
             End Try
