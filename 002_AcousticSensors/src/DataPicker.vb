@@ -63,9 +63,10 @@ Public Class frmDataPicker
     ''' Both rectangles are empty until Form_Load sizes them.
     ''' </summary>
     Private Sub PaintForm(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        Dim pen1 As New Pen(Color.Black, 4)
-        e.Graphics.DrawRectangle(pen1, ShownRectangle)
-        e.Graphics.DrawRectangle(pen1, HiddenRectangle)
+        Using pen1 As New Pen(Color.Black, 4)
+            e.Graphics.DrawRectangle(pen1, ShownRectangle)
+            e.Graphics.DrawRectangle(pen1, HiddenRectangle)
+        End Using
     End Sub
 
     Private Sub DisplayHiddenCollection()
