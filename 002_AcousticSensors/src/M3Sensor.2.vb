@@ -225,15 +225,13 @@ Partial Public Class M3Sensor
             Thresh2TimeSpStandardT1 = Thresh2To3Delay + 300
             Thresh3TimeSpStandardT1 = Thresh2To3Delay + 600
             If UltrasonicFWVersion >= 24 Then
-                If Blanking1mSec = -1 Then Blanking1mSec = ExtendedBlanking1
-                If ExtendedBlanking1 Then
-                    Dim Blanking1TimeMSec As Double
+                ' DistanceToTime returns seconds, so *1000 gives ms and *mSec2Timer1Units gives
+                ' ticks, and Int(x + 0.5) rounds half up. With 10 in at A2D 120: 0.001478 s, 1.478
+                ' ms, 2955.6, so 2956 ticks.
+                If Blanking1mSec = -1 Then Blanking1mSec = DistanceToTime(ExtendedBlanking1, TemperatureA2D) * 1000
+                If Blanking1mSec <> 0 Then
                     Dim Blanking1TimeT1 As Integer
-                    Blanking1TimeMSec = DistanceToTime(ExtendedBlanking1, TemperatureA2D)
-                    ' DistanceToTime returns seconds, so *1000 gives ms and *mSec2Timer1Units
-                    ' gives ticks, and Int(x + 0.5) rounds half up. With 10 in at A2D 120:
-                    ' 0.001478 s, 1.478 ms, 2955.6, so 2956 ticks.
-                    Blanking1TimeT1 = CInt(Int(Blanking1TimeMSec * 1000 * mSec2Timer1Units + 0.5))
+                    Blanking1TimeT1 = CInt(Int(Blanking1mSec * mSec2Timer1Units + 0.5))
                     ' The blanking time pushes both switch times later by the same amount, so the
                     ' 2-to-3 spacing is kept.
                     Thresh2TimeSpStandardT1 += Blanking1TimeT1
@@ -259,11 +257,10 @@ Partial Public Class M3Sensor
             Thresh3TimeSpStandardT1 = Thresh2To3Delay + 1600
             Thresh4TimeSpStandardT1 = Thresh4TimeSpDefaultT1
             If UltrasonicFWVersion >= 11 Then
-                If ExtendedBlanking1 Then
-                    Dim Blanking1TimeMSec As Double
+                If Blanking1mSec = -1 Then Blanking1mSec = DistanceToTime(ExtendedBlanking1, TemperatureA2D) * 1000
+                If Blanking1mSec <> 0 Then
                     Dim Blanking1TimeT1 As Integer
-                    Blanking1TimeMSec = DistanceToTime(ExtendedBlanking1, TemperatureA2D)
-                    Blanking1TimeT1 = CInt(Int(Blanking1TimeMSec * 1000 * mSec2Timer1Units + 0.5))
+                    Blanking1TimeT1 = CInt(Int(Blanking1mSec * mSec2Timer1Units + 0.5))
                     Thresh2TimeSpStandardT1 += Blanking1TimeT1
                     Thresh3TimeSpStandardT1 += Blanking1TimeT1
                 End If
