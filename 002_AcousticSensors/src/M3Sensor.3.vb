@@ -648,7 +648,7 @@ Partial Public Class M3Sensor
             .Signed = False 'Decimal number, limited by the number of bytes
             .UserUnits = "Samples, as a power of 2"
             .UserToFwFactor = 1
-            .Minimum = 1
+            .Minimum = 0
             ' Each step doubles the number of samples: 3 means 8 samples, and the Maximum of 5
             ' means 32.
             .Maximum = 5
