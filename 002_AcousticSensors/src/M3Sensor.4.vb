@@ -647,6 +647,7 @@ Trace2:
             ' whatever the firmware version.
             CommandForNextBlock2(3) = FirstOccurrence
             Response = M3Communication.SendMessageAndGetResponse(MACbytes, mbyteIDTag, mbyteHostID, CommandForNextBlock2, "M3Sensor.Waveform(Resend)")
+            BlockReturned = Response(4)
             GoTo CopyBlock
 Trace3:
             ' A failed resend is fatal unless the user aborted. After an abort, the partial
