@@ -280,7 +280,7 @@ Partial Public Class M3Sensor
 SendFailed:
                 Tries = Tries + 1
                 If Tries >= BootloaderBlockMaxTries Then Err.Raise(errorBootloader, "M3Sensor.Bootload", "Bootloader - Max tries failed to send block (code 6)")
-                On Error GoTo 0
+                On Error GoTo -1
             Loop
             If PBar IsNot Nothing Then
                 PBar.Value = BlockIndex
@@ -300,7 +300,6 @@ SendFailed:
         ByteCommand(0) = 8 : ByteCommand(1) = 250 : ByteCommand(2) = 13 : ByteCommand(3) = 96
         ByteCommand(4) = CheckSum And 255
         ReDim ByteResponse(1)
-        On Error Resume Next
         ByteResponse = SendMessageAndGetResponse(MACbytes, mbyteIDTag, mbyteHostID, ByteCommand, "M3Sensor.Bootload (code 9)")
         If ByteResponse(4) <> 83 Then Err.Raise(errorBootloader, "M3Sensor.Bootload", "Sensor did not send success message (code 10)")
 
@@ -334,6 +333,7 @@ ModelInfoFailed:
             Available = False
             Exit Function
         End If
+        Exit Function
 
 Done:
         mbooAvailable = True
