@@ -316,6 +316,7 @@ Partial Public Class M3Sensor
                 Catch ex As Exception
                     MsgBox(Err.Description, vbOKOnly, "File Problem")
                     ReadFile2.Close()
+                    Err.Raise(errorM3DataFile, "M3Sensor.New", "The selected file is not an M3 data file.")
                     Exit Sub
                 End Try
             ElseIf ThisString.Contains(UCase("PythonM3DataVersion")) = True Then
@@ -394,6 +395,8 @@ Partial Public Class M3Sensor
                 ElseIf Err.Number = vbObjectError + 5559 Or Err.Number = vbObjectError + 5556 Then
                     Available = False
                     Exit Sub
+                Else
+                    Err.Raise(Err.Number, Err.Source, Err.Description)
                 End If
 
             End Try
@@ -484,6 +487,7 @@ Partial Public Class M3Sensor
             ' Collection keys are case-insensitive, and a repeated name raises an error here.
             CPCol.Add(Value, Name)
         Loop
+        ReadFile.Close()
 
         PopulateSensorDataObject(MD, CPCol)
 
@@ -573,6 +577,7 @@ Partial Public Class M3Sensor
                     PA(i) = CByte(mstrings(i))
                 Catch ex As Exception
                     Application.DoEvents()
+                    Throw
                 End Try
             Next
         End If
