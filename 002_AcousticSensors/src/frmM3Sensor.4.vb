@@ -141,8 +141,11 @@ Partial Public Class frmM3Sensor
             Catch ex As Exception
             End Try
         Finally
-            WDSW.Flush()
-            WDSW.Dispose()
+            If WDSW IsNot Nothing Then
+                WDSW.Flush()
+                WDSW.Dispose()
+                WDSW = Nothing
+            End If
         End Try
     End Sub
 #End Region
