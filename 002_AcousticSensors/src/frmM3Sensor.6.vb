@@ -98,6 +98,7 @@ Partial Public Class frmM3Sensor
             FreqByte1 = CByte(TestPeriod And 255)
         Catch ex As Exception
             MsgBox(Err.Description, MsgBoxStyle.OkOnly, "Exception")
+            btnSendCommand.Enabled = True
             Exit Sub
         End Try
 
@@ -159,20 +160,25 @@ Partial Public Class frmM3Sensor
         ManualBytes = txtManualBytesOut.Text   'take contents of this textbox, store, parse and send.
 
         ' Tokens must be single-space separated values from 0 to 255. Any other token makes CByte
-        ' throw.
-        spl = ManualBytes.Split(" "c)    'array containing bytes as text characters (each array element is a byte)
-        i = 0                            'initialize byte array element of message to send
-        For j = 0 To spl.GetUpperBound(0)
-            n = CByte(spl(j))            'Convert from text characters to a byte
-            bytArrayOut(j + 8) = n       'bytArrayOut contains both the 8 byte subnet address as well as the actual message in decimal byte format.
-            i = i + n                    'keeping a sum of all the bytes in the message for a local CHECKSUM
-        Next j
+        ' throw, and the error is shown with nothing sent.
+        Try
+            spl = ManualBytes.Split(" "c)    'array containing bytes as text characters (each array element is a byte)
+            i = 0                            'initialize byte array element of message to send
+            For j = 0 To spl.GetUpperBound(0)
+                n = CByte(spl(j))            'Convert from text characters to a byte
+                bytArrayOut(j + 8) = n       'bytArrayOut contains both the 8 byte subnet address as well as the actual message in decimal byte format.
+                i = i + n                    'keeping a sum of all the bytes in the message for a local CHECKSUM
+            Next j
 
-        'mask off any bits higher than bit 7
-        i = i And 255
+            'mask off any bits higher than bit 7
+            i = i And 255
 
-        'Now we jave the sum of all the bytes in the message. If greater than 255, we need the low 8 bits.
-        bytArrayOut(spl.GetUpperBound(0) + 9) = CByte(i)
+            'Now we jave the sum of all the bytes in the message. If greater than 255, we need the low 8 bits.
+            bytArrayOut(spl.GetUpperBound(0) + 9) = CByte(i)
+        Catch ex As Exception
+            MsgBox(Err.Description, MsgBoxStyle.OkOnly, "Exception")
+            Exit Sub
+        End Try
         For j = 0 To spl.GetUpperBound(0) + 9
             Me.lstBytesSent.Items.Add(CStr(bytArrayOut(j)))   'list out all bytes to send in the dialog "conversation" box
         Next j
@@ -311,7 +317,12 @@ Partial Public Class frmM3Sensor
 
     Private Sub txtFrequency_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFrequency.LostFocus
         'update UserTestFreq, then set actual frequency value based on possibly translated test frequency based on 50% duty cycle checkbox value.
-        UserTestFreq = CInt(Me.txtFrequency.Text)
+        Try
+            UserTestFreq = CInt(Me.txtFrequency.Text)
+        Catch ex As Exception
+            MsgBox(Err.Description, MsgBoxStyle.OkOnly, "Exception")
+            Exit Sub
+        End Try
         GetNearestTestFreq()
     End Sub
 
@@ -408,8 +419,9 @@ Partial Public Class frmM3Sensor
                     myFileStream.WriteLine(tempstring & "  " & CStr(Sensor.WaveformData(j)))
                 Next
             Catch kk As Exception
-                ' A write error ends the export quietly. Finally still flushes and disposes the
+                ' A write error is reported and ends the export. Finally still flushes and disposes the
                 ' writer.
+                MsgBox(kk.Message, MsgBoxStyle.OkOnly, "File Write Error")
                 Exit Sub
             Finally
                 myFileStream.Flush()
