@@ -590,7 +590,7 @@ L0:
         If ValueOK(Sensor.PresetTemperatureEnablePS, txtTemperatureCompensation) = False Then Exit Function
 
         ' Preset temperature for chip
-        If (CDbl(txtPresetTemperature.Text) < (-39.4) Or CDbl(txtPresetTemperature.Text) > 95.0) Then
+        If Not IsNumeric(txtPresetTemperature.Text) OrElse (CDbl(txtPresetTemperature.Text) < (-39.4) Or CDbl(txtPresetTemperature.Text) > 95.0) Then
             ' The preset temperature range is fixed here in typed degrees, -39.4 to 95.0, and is
             ' not taken from PresetTemperaturePS. Only the name in the message comes from the
             ' structure, and this message lacks the note that the ValueOK messages carry.
