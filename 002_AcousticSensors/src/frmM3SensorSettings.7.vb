@@ -94,6 +94,7 @@ Partial Public Class frmM3SensorSettings
                     Me.txtError.Text = Me.Sensor.Errors.ToString
                 Case MsgBoxResult.No
                     MsgBox("No settings were saved.", MsgBoxStyle.OkOnly, "Abort function")
+                    Me.ValidSettings = False
                     GoTo ExitProcedure
                 Case MsgBoxResult.Cancel
                     ' do nothing
@@ -307,6 +308,7 @@ ExitProcedure:
         Dim i As Integer
 
         For i = 0 To 5
+            If i = 3 Then GoTo NotSensitivity
             If Me.cboThresh1LP.SelectedIndex + 1 <> Me.Sensor.SensitivitiesLP(i).Thresh1 Then GoTo NotSensitivity
             If Me.cboThresh2LP.SelectedIndex <> Me.Sensor.SensitivitiesLP(i).Thresh2 Then GoTo NotSensitivity
 
