@@ -63,6 +63,30 @@ Public Class CommTests
     End Sub
 
     <Fact>
+    Public Sub FirmwareUploadNotConfirmedBySensorFails()
+        M3Communication.MaxTries = 1 : M3Communication.TimeOut = 400
+        Using Peer As New ScriptedPeer
+            Dim Sensor As M3Sensor = BootloaderSensor(Peer)
+            ' each step acknowledged, but the final checksum answered 70, not the success code 83
+            Peer.Script = Function(f)
+                              Select Case f(10)
+                                  Case 5, 6 : Return ScriptedPeer.Reply(MAC, 1, 251, 6, &HC8, 250)
+                                  Case 71 : Return ScriptedPeer.Reply(MAC, 1, 251, 6, &HC8, 71)
+                                  Case 7 : Return ScriptedPeer.Reply(MAC, 1, 251, 7, 250, 13, 96)
+                                  Case Else : Return ScriptedPeer.Reply(MAC, 1, 251, 6, 250, 70)
+                              End Select
+                          End Function
+            Dim Message As String = ""
+            Try
+                Sensor.Bootload(New Byte(99) {})
+            Catch ex As Exception
+                Message = Err.Description
+            End Try
+            Assert.Equal("Sensor did not send success message (code 10)", Message)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AbortCommRaises5560AndSendsNothing()
         M3Communication.MaxTries = 2 : M3Communication.TimeOut = 1000
         Using Peer As New ScriptedPeer

@@ -254,7 +254,9 @@ Public Class ProductionTests
             Dim Ce As frmCeTest = M3.My.MyProject.Forms.frmCeTest
             Ce.Show()
             Dim CsvFile As String = Ce.txtFilePath.Text
+            Dim StartEnabledWhileRunning As Boolean = True
             W.Start(Sub()
+                        If Ce.lblRecordsStored.Text = "1" Then StartEnabledWhileRunning = Ce.btnStartTest.Enabled
                         If Ce.lblRecordsStored.Text = "2" Then Ce.btnEndTest.PerformClick()
                     End Sub)
             Ce.btnStartTest.PerformClick()                      ' returns after End Test
@@ -263,6 +265,16 @@ Public Class ProductionTests
             Assert.Equal(3, Lines.Length)
             Assert.Matches("^[^,]+,[^,]+,\d+,20\.\d\d$", Lines(1))
             Assert.False(Ce.btnEndTest.Enabled)
+            Assert.False(StartEnabledWhileRunning)              ' no second test inside a running one
+
+            ' a second test with the same sensor goes to the next file and shows the sensor's MAC
+            Dim NextFile As String = Ce.txtFilePath.Text
+            W.Start(Sub()
+                        If Ce.lblRecordsStored.Text = "1" Then Ce.btnEndTest.PerformClick()
+                    End Sub)
+            Ce.btnStartTest.PerformClick()
+            Assert.Equal("00:13:A2:00:40:4B:AE:E7", Ce.lblMac.Text)
+            Assert.Equal(2, File.ReadAllLines(NextFile).Length)
         End Using
     End Sub
 

@@ -112,6 +112,9 @@ Public Class SensorJobTests
             Next
             Assert.Equal({"yes|" & MacE6, "yes|" & MacE7}, Rows())
             Assert.Equal({MacE6, MacE7}, M3.My.MySettings.Default.OnLineMACs.Cast(Of String)().OrderBy(Function(m) m).ToArray())
+            ' a second search replaces the first one's windows
+            Main.SearchForSensorsToolStripMenuItem.PerformClick()
+            Assert.Equal(2, Main.MdiChildren.OfType(Of frmM3Sensor)().Count())
         End Using
     End Sub
 
@@ -154,6 +157,15 @@ Public Class SensorJobTests
             Assert.Equal(0, M3.CodeModule.colSensorsUnavailable.Count)
             Assert.Equal(2, M3Communication.MaxTries)
             Assert.False(Main.SearchForUnavailableSensorsOnlyToolStripMenuItem.Available)
+
+            ' B's misc-info reply too short to give its firmware versions: listed as not available
+            Peer.Script = Function(f)
+                              If f(6) = 255 AndAlso f(7) = 255 Then Return ScriptedPeer.Reply(A, 1, 251, 6, 250, 3).Concat(ScriptedPeer.Reply(B, 1, 251, 6, 250, 3)).ToArray()
+                              If f(7) = A(7) Then Return ScriptedPeer.Reply(A, 1, 251, 6, 250, 3)
+                              Return ScriptedPeer.Reply(B, 1, 251, 6, 100, 51)
+                          End Function
+            Main.SearchForSensorsToolStripMenuItem.PerformClick()
+            Assert.Equal({"yes|" & MacE6, "NO|" & MacE7}, Rows())
         End Using
     End Sub
 
