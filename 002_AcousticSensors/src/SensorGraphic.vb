@@ -9,6 +9,9 @@ Imports System.Math
 Partial Public Class SensorGraphic
 
     Private Painting As Boolean
+    ' made once, not on every paint
+    Private Shared ReadOnly AxisFont As New Font("Arial", 8)
+    Private Shared ReadOnly TitleFont As New Font("Arial", 10, FontStyle.Bold)
 
     Private Sub PaintHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         ' Mono repaints the chart while the lost-sensor box below is up; that paint is skipped.
@@ -40,7 +43,6 @@ Partial Public Class SensorGraphic
             If XTic <= 0 Then XTic = 20
             If YTic <= 0 Then YTic = 1
 
-            Dim AxisFont As New Font("Arial", 8)
             Dim Left0 As Single = px(PctXMargin)
             Dim Bottom0 As Single = VoltsToY(YMin)
             g.Clear(BackColor)
@@ -64,7 +66,7 @@ Partial Public Class SensorGraphic
             Loop
             g.DrawString(XLabel, AxisFont, Brushes.Black, Width / 2 - 40, Bottom0 + py(5))
             g.DrawString(YLabel, AxisFont, Brushes.Black, 2, py(45))
-            g.DrawString(Title, New Font("Arial", 10, FontStyle.Bold), Brushes.Black, Width / 2 - 60, 2)
+            g.DrawString(Title, TitleFont, Brushes.Black, Width / 2 - 60, 2)
 
             ' samples, spread evenly from the start to the end time; zeroed data leaves the axes alone
             If Data IsNot Nothing AndAlso Array.Exists(Data, Function(b) b <> 0) Then
