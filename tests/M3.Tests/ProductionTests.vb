@@ -99,7 +99,7 @@ Public Class ProductionTests
         End Sub
     End Class
 
-    ''' <summary>Job 16: M3-Production started as a user starts it (its switches, a working folder
+    ''' <summary>M3-Production started as a user starts it (its switches, a working folder
     ''' holding the station's files) reads the control and serial-number files, finds the reference
     ''' sensor and opens the part-number window. The operator clicks at each step and presses S to
     ''' skip the power-cycle waits.</summary>
@@ -131,7 +131,7 @@ Public Class ProductionTests
         End Using
     End Sub
 
-    ''' <summary>Job 17: a part number chosen in the list gives its firmware version and checksum;
+    ''' <summary>A part number chosen in the list gives its firmware version and checksum;
     ''' "ES" opens the old-unit choices, whose OK records them.</summary>
     <Fact>
     Public Sub PartNumberChoiceAndOldUnitChoices()
@@ -162,7 +162,7 @@ Public Class ProductionTests
         End Using
     End Sub
 
-    ''' <summary>Job 17: a part number typed or scanned (keys, then Enter) chooses the row whose part
+    ''' <summary>A part number typed or scanned (keys, then Enter) chooses the row whose part
     ''' number equals it and starts the test; text that matches no row chooses nothing.</summary>
     <Fact>
     Public Sub PartNumberTypedChoosesItsOwnRowAndEnterStartsTheTest()
@@ -205,7 +205,7 @@ Public Class ProductionTests
                                   Application.OpenForms.OfType(Of frmScanPartNumber).Any(), 240))
     End Sub
 
-    ''' <summary>Job 18: a good unit passes every step; its serial number is written to it and the
+    ''' <summary>A good unit passes every step; its serial number is written to it and the
     ''' serial-number file advanced; the low/high gain sensor files and the database row are written.</summary>
     <Fact>
     Public Sub ProductionTestOfAGoodUnitPasses()
@@ -228,7 +228,7 @@ Public Class ProductionTests
         End Using
     End Sub
 
-    ''' <summary>Job 18, fail path: a unit whose range is out of limits fails there; its record is
+    ''' <summary>The fail path: a unit whose range is out of limits fails there; its record is
     ''' written as a failure and no serial number is used.</summary>
     <Fact>
     Public Sub UnitOutOfRangeEndsInTheFailPath()
@@ -245,7 +245,7 @@ Public Class ProductionTests
         End Using
     End Sub
 
-    ''' <summary>Job 19: the CE test finds the one sensor, acquires and stores every 7 s and writes
+    ''' <summary>The CE test finds the one sensor, acquires and stores every 7 s and writes
     ''' one CSV row per reply until End Test.</summary>
     <Fact>
     Public Sub CeTestWritesOneRowPerAcquisition()

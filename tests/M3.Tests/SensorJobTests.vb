@@ -1,6 +1,7 @@
 ''' <summary>
-''' The sensor jobs of M3 (jobs.md 3, 4, 7, 8, 9, 13) through the program's own menus, windows and
-''' buttons, against the sensor stand-in (or a scripted peer where a sensor must misbehave).
+''' The sensor jobs of M3 (search, sensor list, settings, data and history, Auto-Send monitor)
+''' through the program's own menus, windows and buttons, against the sensor stand-in (or a
+''' scripted peer where a sensor must misbehave).
 ''' </summary>
 <Collection("serial")>
 Public Class SensorJobTests

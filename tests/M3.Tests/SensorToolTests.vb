@@ -49,7 +49,7 @@ Public Class SensorToolTests
         Return Sensor.ReadEeprom(Address, Count).Skip(7).Take(Count).ToArray()
     End Function
 
-    ' Job 10: Acquire Waveform fetches 28 blocks and draws them; Zoom narrows the chart; Abort
+    ' Acquire Waveform fetches 28 blocks and draws them; Zoom narrows the chart; Abort
     ' stops an acquisition and blanks what came in.
     <Fact>
     Public Sub WaveformAcquiredDrawnZoomedAndAborted()
@@ -90,7 +90,7 @@ Public Class SensorToolTests
         First.PerformClick()
     End Sub
 
-    ' Job 10: Abort during a 1-cycle acquisition (which reads the high EEPROM after the blocks),
+    ' Abort during a 1-cycle acquisition (which reads the high EEPROM after the blocks),
     ' in the blocks or in that read, stops it the same way: chart blanked, nothing raised while
     ' the chart is drawn.
     <Fact>
@@ -118,7 +118,7 @@ Public Class SensorToolTests
         End Using
     End Sub
 
-    ' Job 11: a bundled image and a *.bin file whose name holds no version (frmWhatVersionFW)
+    ' A bundled image and a *.bin file whose name holds no version (frmWhatVersionFW)
     ' programmed after the confirmation; Keep Radio Awake acknowledged.
     <Fact>
     Public Sub FirmwareBundledAndFileProgrammedRadioKeptAwake()
@@ -150,7 +150,7 @@ Public Class SensorToolTests
         End Using
     End Sub
 
-    ' Job 11: firmware 28 runs on bootloader 2; V32 needs bootloader 3, loaded first on Yes.
+    ' Firmware 28 runs on bootloader 2; V32 needs bootloader 3, loaded first on Yes.
     <Fact>
     Public Sub BootloaderUpgradedBeforeNewerFirmware()
         Using S As New SimulatedSensors("0013A200404BAEE6:51:28")
@@ -164,7 +164,7 @@ Public Class SensorToolTests
         End Using
     End Sub
 
-    ' Job 11: firmware older than the sensor's bootloader 2 serves is refused before anything
+    ' Firmware older than the sensor's bootloader 2 serves is refused before anything
     ' is sent; the version comes from the "V##" in the file name.
     <Fact>
     Public Sub FirmwareForOlderBootloaderRefused()
@@ -189,7 +189,7 @@ Public Class SensorToolTests
         End Using
     End Sub
 
-    ' Job 11: a sensor that only runs its bootloader opens on the programming tab alone and
+    ' A sensor that only runs its bootloader opens on the programming tab alone and
     ' gets firmware from there.
     <Fact>
     Public Sub SensorWithoutFirmwareFoundAndProgrammed()
@@ -207,7 +207,7 @@ Public Class SensorToolTests
         End Using
     End Sub
 
-    ' Job 12: range and temperature calibration, serial number, watchdog values, test ultrasonics.
+    ' Range and temperature calibration, serial number, watchdog values, test ultrasonics.
     <Fact>
     Public Sub FactoryCalibrationSerialNumberWatchdogAndUltrasonics()
         Using S As New SimulatedSensors("0013A200404BAEE6:51")
@@ -251,7 +251,7 @@ Public Class SensorToolTests
         End Using
     End Sub
 
-    ' Job 12: EEPROM views, 1- and 2-byte writes, a manual frame, boot.
+    ' EEPROM views, 1- and 2-byte writes, a manual frame, boot.
     <Fact>
     Public Sub FactoryEepromViewsWritesManualFrameAndBoot()
         Using S As New SimulatedSensors("0013A200404BAEE6:51")
@@ -301,7 +301,7 @@ Public Class SensorToolTests
         End Using
     End Sub
 
-    ' Job 12: Save Waveform to File writes the samples; Serialize writes the sensor as XML.
+    ' Save Waveform to File writes the samples; Serialize writes the sensor as XML.
     <Fact>
     Public Sub FactoryWaveformSavedAndSensorSerialized()
         Using S As New SimulatedSensors("0013A200404BAEE6:51")
@@ -327,7 +327,7 @@ Public Class SensorToolTests
         End Using
     End Sub
 
-    ' Job 14: the factory window sends a typed frame (checksum added) to a typed MAC and lists
+    ' The factory window sends a typed frame (checksum added) to a typed MAC and lists
     ' the bytes that come back.
     <Fact>
     Public Sub FactoryWindowSendsRawFrameAndListsReply()
