@@ -220,12 +220,12 @@ Module CodeModule
     Friend Sub DisplayOnlyCheckedSensors()
 
         Dim Indx As Integer
-        Dim SerNum As String
+        Dim MAC As String
 
         For Indx = 0 To frmSensorListOnLine.lvSensorListOnLine.Items.Count - 1
             ' Column 2 holds the MAC that is used as the key into colSensors. Column 1 is the
             ' availability text.
-            SerNum = frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).SubItems(2).Text
+            MAC = frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).SubItems(2).Text
             If frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).Checked Then
                 ' A checked row whose availability is "NO" is unchecked instead of shown.
                 If frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).SubItems(1).Text = "NO" Then
@@ -234,14 +234,14 @@ Module CodeModule
                     ' A missing sensor key or a missing form is ignored, so one bad row does not
                     ' stop the loop.
                     Try
-                        CType(colSensors(SerNum), M3Sensor).SensorForm.Visible = True
+                        CType(colSensors(MAC), M3Sensor).SensorForm.Visible = True
                     Catch ex As Exception
 
                     End Try
                 End If
             ElseIf frmSensorListOnLine.lvSensorListOnLine.Items.Item(Indx).SubItems(1).Text = "yes" Then
                 Try
-                    CType(colSensors(SerNum), M3Sensor).SensorForm.Visible = False
+                    CType(colSensors(MAC), M3Sensor).SensorForm.Visible = False
                 Catch ex As Exception
 
                 End Try

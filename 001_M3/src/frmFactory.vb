@@ -59,15 +59,15 @@ Public Class frmFactory
         btnSendCommand.Visible = False
         btnStopWaiting.Visible = True
         Me.Refresh()
-        Dim ResponseTimeNotSet As Boolean = False
+        Dim ResponseTimeSet As Boolean = False
         Do
             ' Lets the Stop Waiting click run; that click is the only way this loop ends.
             Application.DoEvents()
             If AcousticSensors.M3Communication.SerialPort.BytesToRead > 0 Then
                 ' Only the first received byte sets the response time.
-                If ResponseTimeNotSet = False Then
+                If ResponseTimeSet = False Then
                     txtResponseTime.Text = sw.ElapsedTime
-                    ResponseTimeNotSet = True
+                    ResponseTimeSet = True
                 End If
                 IndexCounter += 1
                 Dim IndexCounterDisplay As Integer = IndexCounter

@@ -139,7 +139,7 @@ Partial Public Class frmM3Sensor
         ' 80 bytes hold the 8 MAC bytes, up to 71 message bytes and 1 checksum byte.
         Dim bytArrayOut(79) As Byte 'initialized to all zeros
         Dim MacBytes(7) As Byte
-        Dim Finished As Boolean
+        Dim ResponseTimeSet As Boolean
         Dim ManualBytes As String
         Dim Word As String
         Dim ResponseTimer As New Stopwatch
@@ -196,16 +196,16 @@ Partial Public Class frmM3Sensor
         Me.btnStopWaiting.Visible = True
         Me.TabControl1.Refresh()       'needed to show the abort button
 
-        Finished = False
+        ResponseTimeSet = False
         ' Polls until btnStopWaiting sets StopWaiting. DoEvents is what lets that click, and any
         ' repaint, run while this loop spins.
         Do
             Application.DoEvents()
             If M3Communication.SerialPort.BytesToRead > 0 Then
-                If Not Finished Then
+                If Not ResponseTimeSet Then
                     ' Response time is taken only at the first received byte.
                     Me.txtResponseTime.Text = CStr(ResponseTimer.ElapsedTime)
-                    Finished = True
+                    ResponseTimeSet = True
                 End If
                 j = j + 1  'literally just a counter to show which byte #(the far left in the list box.) Could have used j as a counter, but is different from the value read.
                 i = j
