@@ -1228,8 +1228,7 @@ done:
         Try
             LoadEnvironmentSuccess = False
             LoadEnvironmentFailure = False
-            ' 35000 ms matches LoadEnvironmentTimeOutSec; change both together.
-            frmProduction.tmrTimeOutPM3.Interval = 35000
+            frmProduction.tmrTimeOutPM3.Interval = LoadEnvironmentTimeOutSec * 1000
             frmProduction.tmrTimeOutPM3.Enabled = True
 
             Dim CommandString As String

@@ -1262,7 +1262,7 @@ SearchForSensors:
         OriginalSerialNumberValid = False
         ' Numbers from 2000 to 1000000 inclusive count as already assigned. The same window drives
         ' the later old-sensor prompts and the range check on new numbers.
-        If UutSensor.SerialNumber >= 2000 And UutSensor.SerialNumber <= 1000000 Then
+        If UutSensor.SerialNumber >= LowestValidSerialNumber And UutSensor.SerialNumber <= HighestValidSerialNumber Then
             OriginalSerialNumberValid = True
         End If
 
@@ -1347,7 +1347,7 @@ SkipSettingDefaults:
         DataBase.DataBaseRecord.TemperatureCalPF = "skip"
         ' A retest recalibrates without asking.
         If OldUnitProgramWithProMate = True Then
-        ElseIf UutSensor.SerialNumber >= 2000 And UutSensor.SerialNumber <= 1000000 Then
+        ElseIf UutSensor.SerialNumber >= LowestValidSerialNumber And UutSensor.SerialNumber <= HighestValidSerialNumber Then
             Select Case MsgBox("The Unit Under Test, Serial Number " + UutSensor.SerialNumber.ToString + ", has already passed the M3 Quality Control Test Program." + vbCrLf + "Re-calibrate the temperature probe?", MsgBoxStyle.YesNo, "Old Sensor")
                 Case MsgBoxResult.No
                     GoTo SkipTemperatureProbeCal
@@ -1866,7 +1866,7 @@ SN:
 
         BlinkMe(Label19)
 
-        If UutSensor.SerialNumber >= 2000 And UutSensor.SerialNumber <= 1000000 Then
+        If UutSensor.SerialNumber >= LowestValidSerialNumber And UutSensor.SerialNumber <= HighestValidSerialNumber Then
             ' A retest keeps the number assigned on the first pass instead of drawing another.
             If OldUnitProgramWithProMate = True Then GoTo HaveDoneOverAllTestsNeedToReactivateTheSensor
             Dim S$ = "The existing Serial Number, " + UutSensor.SerialNumber.ToString + ", is in the protected range." + vbCrLf + "Notify Engineering." + vbCrLf + "Overwrite the existing serial number ?"
@@ -1904,7 +1904,7 @@ SN:
         End Select
 
         'Failsafe test
-        If SerialNumberToProgram < 2000 Or SerialNumberToProgram > 1000000 Then
+        If SerialNumberToProgram < LowestValidSerialNumber Or SerialNumberToProgram > HighestValidSerialNumber Then
             MsgBox("The next Serial Number is not in the valid range. Notify Engineering. Program will terminate", MsgBoxStyle.OkOnly, "Invalid Serial Number")
             DataBase.DataBaseRecord.ProgramSNPF = "FAIL(1)"
             'documentation is written at the end of the program
