@@ -460,7 +460,6 @@ Partial Public Class M3Sensor
 
         Dim Name As String
         Dim Value As String
-        Dim CloseBracket2Locatino = CloseBracketLocation - OpenBracketLocation - 1
 
         Do
             ThisString = ReadFile.ReadLine
@@ -482,8 +481,8 @@ Partial Public Class M3Sensor
             Dim OpenBracket2Location As Integer = ThisString.LastIndexOf(OpenBracket)
             NameLength = CloseBracketLocation - OpenBracketLocation - 1
             Name = Mid(ThisString, OpenBracketLocation + 2, NameLength)
-            CloseBracket2Locatino = OpenBracket2Location - CloseBracketLocation - 1
-            Value = Mid(ThisString, CloseBracketLocation + 2, CloseBracket2Locatino)
+            ValueLength = OpenBracket2Location - CloseBracketLocation - 1
+            Value = Mid(ThisString, CloseBracketLocation + 2, ValueLength)
             ' Collection keys are case-insensitive, and a repeated name raises an error here.
             CPCol.Add(Value, Name)
         Loop
@@ -554,7 +553,6 @@ Partial Public Class M3Sensor
     Private Function PythonStringToByteArray(ByVal PS As String, ByVal Delimeter As String) As Byte()
 
         Dim delims(0) As Char
-        delims(0) = " "c
         delims(0) = CChar(Delimeter)
         Dim mstrings() As String
         mstrings = PS.Split(delims)
