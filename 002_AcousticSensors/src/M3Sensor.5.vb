@@ -41,7 +41,7 @@ Partial Public Class M3Sensor
         ' so BytesToWrite must not exceed 247.
         byteCommand(0) = 8 + BytesToWrite : byteCommand(1) = &H19 'Command
         ' Addresses go low byte first and must be below 65536, or the high byte overflows.
-        byteCommand(2) = CInt(StartAddress) And &HFF : byteCommand(3) = CInt(StartAddress) \ 256
+        byteCommand(2) = StartAddress And &HFF : byteCommand(3) = StartAddress \ 256
         byteCommand(4) = BytesToWrite
         For index As Integer = 0 To BytesToWrite - 1 : byteCommand(index + 5) = Values(index) : Next index
 

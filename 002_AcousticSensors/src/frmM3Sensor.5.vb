@@ -49,7 +49,7 @@ Partial Public Class frmM3Sensor
                 fWVF97.CallingForm = Me
                 fWVF97.ShowDialog()
                 If FWverFromUser = 0 Then GoTo UpdateCalButtons        '  FWverFromUser is the Verion # requested by User
-                ReqVersion = CInt(FWverFromUser)
+                ReqVersion = FWverFromUser
             ElseIf ReqFWversion <= 23 Then
                 ReqVersion = 1
             ElseIf ReqFWversion > 23 And ReqFWversion < 29 Then
