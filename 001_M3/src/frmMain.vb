@@ -494,11 +494,11 @@ TryAgain:
 
         If My.Settings.DisableDeepSleepOnStartUp Then
             'clear deep sleep timer to keep awake for rest of program.
-            Dim GetAllExtendedRegsCmd As Byte() = {9, 25, 65, 0, 1, 0}
+            Dim ClearErrorsCmd As Byte() = {9, 25, 65, 0, 1, 0}
             Dim WriteDeepSleepTimer As Byte() = {10, 25, 4, 0, 2, 0, 0}
             Dim x As Integer
             Dim mac As String
-            Dim xbtMessage(7) As Byte
+            Dim SensorMAC(7) As Byte
 
             x = 0
             ' Both commands go to every discovered MAC twice, 2100 ms apart, with no wait after
@@ -511,13 +511,13 @@ TryAgain:
                         If mac = ReferenceSensorMAC Then Continue For
                     End If
 
-                    xbtMessage = M3Sensor.strMACtoByteArray(mac)
+                    SensorMAC = M3Sensor.strMACtoByteArray(mac)
                     Try
-                        M3Communication.SendMessageAndDontGetResponse(xbtMessage, 1, 251, GetAllExtendedRegsCmd, "frmMain.SearchForSensors.1")
+                        M3Communication.SendMessageAndDontGetResponse(SensorMAC, 1, 251, ClearErrorsCmd, "frmMain.SearchForSensors.1")
                     Catch ex As Exception
                     End Try
                     Try
-                        M3Communication.SendMessageAndDontGetResponse(xbtMessage, 1, 251, WriteDeepSleepTimer, "frmMain.SearchForSensors.2")
+                        M3Communication.SendMessageAndDontGetResponse(SensorMAC, 1, 251, WriteDeepSleepTimer, "frmMain.SearchForSensors.2")
                     Catch ex As Exception
                     End Try
                 Next

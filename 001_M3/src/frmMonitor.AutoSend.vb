@@ -180,7 +180,7 @@ Public Class frmMonitorAutoSend
             AddHandler AcousticSensors.EventSource.GenericError, AddressOf GenericErrorHandler
         Else
             Try
-                AcousticSensors.M3Communication.AbortComm = True  'This will force exit of WaitForCommPkts loop
+                AcousticSensors.M3Communication.AbortComm = True  'This will force exit of the receive loop
 
                 ' Gives the receive loop time to see AbortComm before its handlers are removed and
                 ' the port is closed.
