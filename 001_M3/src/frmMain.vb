@@ -139,13 +139,9 @@ Public Class frmMain
             End Try
             Exit Do
         Loop
-        If NewSensor Is Nothing Then
-            colSensorsUnavailable.Add(MAC, MAC, , )
-            Exit Sub
-        End If
 
 
-        If Not NewSensor.Available Or wtms > mxwtms Then
+        If NewSensor Is Nothing OrElse Not NewSensor.Available Or wtms > mxwtms Then
             'Sensor can not be contacted, so add it to the unavailable sensor collection
             colSensorsUnavailable.Add(MAC, MAC, , )
             NewSensor = Nothing
