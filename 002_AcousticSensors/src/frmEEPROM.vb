@@ -65,7 +65,7 @@ Public Class frmEEPROM
         If Read128 Then
             pbEEPROM.Maximum = 127
             If Read128 Then EEPROMSize = 32
-            StartBlock = 95
+            StartBlock = 96
             BlockStep = 32
         End If
 

@@ -277,12 +277,16 @@ Public Class SensorToolTests
             Assert.StartsWith("300: 232 3 255 ", CStr(View.lbEEPROM.Items(30)))
             Assert.StartsWith("1020: 255 255 255 255", CStr(View.lbEEPROM.Items(102)))
 
+            Dim CommLog As String = IO.Path.GetTempFileName()       ' the program's comm log (MonitorComm)
+            M3Communication.M3CommSW = New IO.StreamWriter(CommLog) : M3Communication.MonitorComm = True
             F.btnShowEEPROM128.PerformClick()
             Dim View128 As frmEEPROM = Application.OpenForms.OfType(Of frmEEPROM).Last()
             For i As Integer = 1 To 100
                 If View128.lbEEPROM.Items.Count > 0 Then Exit For
                 Application.DoEvents() : Threading.Thread.Sleep(50)
             Next
+            M3Communication.MonitorComm = False : M3Communication.M3CommSW.Close() : M3Communication.M3CommSW = Nothing
+            Assert.Contains(" 8 35 96 0 32 ", IO.File.ReadAllText(CommLog))   ' the last block, 96-127, is read
             Assert.Equal(13, View128.lbEEPROM.Items.Count)
             Assert.StartsWith("100: 1 6 ", CStr(View128.lbEEPROM.Items(10)))
 
