@@ -124,10 +124,9 @@ Partial Public Class frmM3Sensor
 
         End Try
         '
-        If Sensor.FirmwareExists Then
+        If Sensor.FirmwareExists AndAlso cboWaveformCycles.Items.Count > 1 Then
             ' Index 1 is the second entry: 4 for the 50 model, and 10 for the 95 and 150 models.
-            ' The list must have at least two entries, which only the three ModelFreq values above
-            ' provide.
+            ' Any other ModelFreq, or a failed read above, leaves the list empty and nothing chosen.
             cboWaveformCycles.SelectedIndex = 1    'Typically display 4 cycles
             cboWaveformCycles.Refresh()
         End If
