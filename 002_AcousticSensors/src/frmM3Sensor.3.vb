@@ -620,7 +620,7 @@ OddManOut:
                 Catch ex As Exception
                     ' Errors other than the two COM errors are ignored here.
                     If ProcessCommError() Then
-                        Exit Sub
+                        GoTo PosDeal
                     End If
                 End Try
 
@@ -628,7 +628,7 @@ OddManOut:
             Case MsgBoxResult.No
 
         End Select
-
+PosDeal:
         AllButtonsEnabled(True)        'Sensor% commands cannot be issued with certainty during wakeup
 
     End Sub

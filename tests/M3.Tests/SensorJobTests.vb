@@ -289,6 +289,12 @@ Public Class SensorJobTests
                         End Sub)
             Assert.Equal({"User Action Verification", "Empty Data History"}, Captions)
             Assert.Empty(F.Sensor.StatusData1D)             ' what Save Sensor to File writes
+            S.Stop()                                        ' the link lost while clearing: the buttons work again
+            WithDialogs(Sub() F.btnClearHistory.PerformClick(),
+                        Sub(W)
+                            If IsMessageBox(W) Then W.DialogResult = DialogResult.Yes
+                        End Sub)
+            Assert.True(F.btnGetHistory.Enabled)
             F.Hide()
         End Using
     End Sub
